@@ -196,17 +196,17 @@ Public Class BasicInfoForm
                 cout += 1
             End If
         Next
-        Frmzhumianban.jibenxxshuju = bcjbxx
+        Frmzhumianban.BasicInfoData = bcjbxx
         ' cout starts at 1 for the fixed fields and adds one for each non-empty box from landline
         ' onward. For example, with only landline and mobile filled, cout is 3 and the height is
         ' 75 + 3 * 40 = 195.
-        Frmzhumianban.jbxx.Height = 75 + cout * 40
-        Frmzhumianban.jbxx.Refresh()
+        Frmzhumianban.BasicInfoBox.Height = 75 + cout * 40
+        Frmzhumianban.BasicInfoBox.Refresh()
         ' The save string always has 12 parts, in the order of jibenstring. A "^" typed into any
         ' field makes extra parts and shifts every later index.
         baocunstr = bcjbxx.Split("^")
 
-        ' Editing updates the row keyed by Frmzhumianban.dqxstiao. Otherwise a new row is
+        ' Editing updates the row keyed by Frmzhumianban.CurrentIndex. Otherwise a new row is
         ' inserted.
         If daorushuju <> "" Then
             xiugai()
@@ -317,8 +317,8 @@ Public Class BasicInfoForm
         cnn_insert.Close()
         cnn_insert.Dispose()
         ' The main panel now points at the new id, so later saves from the panel target this row.
-        Frmzhumianban.xtbh_mb = (maxbh + 1)
-        Frmzhumianban.dqxstiao = maxbh + 1
+        Frmzhumianban.SystemNumber = (maxbh + 1)
+        Frmzhumianban.CurrentIndex = maxbh + 1
 
 
     End Sub
@@ -341,7 +341,7 @@ Public Class BasicInfoForm
         comon_update.Parameters.AddWithValue("@zhiye", baocunstr(10))
         comon_update.Parameters.AddWithValue("@beizhu", baocunstr(11))
         comon_update.Parameters.AddWithValue("@biaojihe", "")
-        comon_update.Parameters.AddWithValue("@xitongbianhao", Frmzhumianban.dqxstiao.ToString)
+        comon_update.Parameters.AddWithValue("@xitongbianhao", Frmzhumianban.CurrentIndex.ToString)
         cnn_update.Open()
         comon_update.ExecuteNonQuery()
         cnn_update.Close()

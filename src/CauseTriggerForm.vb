@@ -122,8 +122,8 @@ Public Class CauseTriggerForm
     End Sub
 
     Private Sub savebyyy()
-        ' Nothing is written while Frmzhumianban.jibenxxshuju is empty.
-        If Frmzhumianban.jibenxxshuju <> "" Then
+        ' Nothing is written while Frmzhumianban.BasicInfoData is empty.
+        If Frmzhumianban.BasicInfoData <> "" Then
             Dim bydata(7) As String
             Dim s As Integer = 0
             Call maxbianhao()
@@ -138,7 +138,7 @@ Public Class CauseTriggerForm
             ' A row is written only when at least one of the eight fields has text. If all are
             ' empty, nothing is saved, yet the dialog still closes with OK.
             If (s = 1) Then
-                Dim dqxstiaos = Frmzhumianban.dqxstiao.ToString
+                Dim dqxstiaos = Frmzhumianban.CurrentIndex.ToString
                 Dim myCnnS As New SqlClient.SqlConnection(ConnectionString)
                 Dim myCmdS As New SqlClient.SqlCommand("insert into 病因诱因 values(@bingyinbianhao,@binglibianhao,@jiluriqi,@bingyin,@bingyinms,@bingyinkzff,@bingyinkzqk,@youyin,@youyinms,@youyinkzff,@youyinkzqk)", myCnnS)
                 myCmdS.Parameters.Add("@bingyinbianhao", SqlDbType.VarChar, 50, "病因编号")
@@ -239,7 +239,7 @@ Public Class CauseTriggerForm
         End If
     End Sub
     Private Sub updateby()
-        If Frmzhumianban.jibenxxshuju <> "" Then
+        If Frmzhumianban.BasicInfoData <> "" Then
             Dim bydata(7) As String
             Dim s As Integer = 0
             For i = 0 To bytxt_list.Count - 1 Step 1

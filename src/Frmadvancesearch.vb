@@ -282,7 +282,7 @@ Public Class Frmadvancesearch
                 If myjb_jb_temp <> "" Then
                     Dim str1() As String = myjb_jb_temp.Split("$")
                     If str1(0) <> "" Then
-                        Frmzhumianban.jibenxxshuju = str1(0)
+                        Frmzhumianban.BasicInfoData = str1(0)
                     End If
                     If str1.Count > 1 Then
                         ' The count piece is turned into an integer by implicit conversion.
@@ -292,11 +292,11 @@ Public Class Frmadvancesearch
             End If
             ' The panel grows 40 per counted field over a base of 75; e.g. a count of 3 gives 195,
             ' and the range 1 to 8 gives 115 to 395.
-            Frmzhumianban.jbxx.Height = 75 + userfulhs1 * 40
-            Frmzhumianban.jbxx.Refresh()
+            Frmzhumianban.BasicInfoBox.Height = 75 + userfulhs1 * 40
+            Frmzhumianban.BasicInfoBox.Refresh()
 
             ' Val takes the leading number of the serial; text with no leading digits gives 0.
-            Frmzhumianban.dqxstiao = Val(i1)
+            Frmzhumianban.CurrentIndex = Val(i1)
 
             Frmzhumianban.selbqjl()
         End If

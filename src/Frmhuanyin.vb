@@ -3,7 +3,7 @@ Public Class Frmhuanyin
     Dim labsys As New Label
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.DoubleBuffered = True
-        Me.BackgroundImage = System.Drawing.Image.FromFile(Application.StartupPath + "\hy02.png")
+        Me.BackgroundImage = System.Drawing.Image.FromFile(Application.StartupPath + "/hy02.png")
 
         '在窗体上生成一个标签label，保存在变量labsys中,而不是保存在哪个label1（我们的需求是label不能出现窗体上）
         '控制label1的各种属性

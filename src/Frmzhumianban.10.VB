@@ -31,7 +31,7 @@ Partial Public Class Frmzhumianban
             For j As Integer = 0 To 2
                 Me.TherapyToolLabels(j).Top = dingbuzhi
             Next
-            Me._orderSelectedIndex = 0
+            Me._lastCornerIndex = 0
         ElseIf EffectListBox.Items.Count = 0 Then
             For j As Integer = 0 To 2
                 Me.TherapyToolLabels(j).Top = dingbuzhi

@@ -145,7 +145,7 @@ Partial Public Class Frmzhumianban
     ''' decodes wins. Decode errors show a message box and the loop carries on. This opens a
     ''' connection for each picture on every repaint.
     ''' </summary>
-    Private Sub qutupianbq(ByVal str As String)
+    Friend Sub qutupianbq(ByVal str As String)
         Dim picleixing As String = "打印"
         Dim img As Image
         Dim myData As Byte() = Nothing

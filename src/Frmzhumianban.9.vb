@@ -179,7 +179,7 @@ Partial Public Class Frmzhumianban
                     Dim cfsj_zb() As String = cfsj.Split("^"c)
                     If _prescriptionToolIndex < cfsj_zb.Count Then
                         If cfsj_list.Items.Count > _prescriptionToolIndex Then '判断当前点击的病情记录是否已经存在于处方病情列表中，存在即进行操作
-                            Dayin.daorucfsj = cfsj_list.Items(_prescriptionToolIndex)
+                            Dayin.PrescriptionText = cfsj_list.Items(_prescriptionToolIndex)
                             Dayin.Show()
                         End If
                     End If

@@ -56,7 +56,7 @@ Partial Public Class Frmzhumianban
     Dim _recordCount As Integer = 0
     Dim _recordBottom As Integer = 200
     Dim ImageSize As Integer = 400
-    Dim CurrentImage As Image
+    Friend CurrentImage As Image
     Dim ImageListBox As New ListBox
     Dim _sectionCode5 As String = "Y,I,N,"
     Dim IsRecordDialogOpen As Boolean = False

@@ -110,10 +110,10 @@ Public Class MedicalRecordForm
     End Sub
     Private Sub savetosjk()
         ' Without patient data nothing is written, and no message is shown.
-        If Frmzhumianban.jibenxxshuju <> "" Then
+        If Frmzhumianban.BasicInfoData <> "" Then
             ' This must run before the insert, because the new number is maxbh + 1.
             maxbianhao()
-            Dim keyhao As String = Frmzhumianban.dqxstiao.ToString
+            Dim keyhao As String = Frmzhumianban.CurrentIndex.ToString
             Dim val(6) As String
             val(0) = DatePicker.Text
             val(1) = Txt1.Text
@@ -187,7 +187,7 @@ Public Class MedicalRecordForm
         connect.Dispose()
     End Sub
     Private Sub updatebqtosjk(ByVal str As String)
-        If Frmzhumianban.jibenxxshuju <> "" Then
+        If Frmzhumianban.BasicInfoData <> "" Then
             Dim vals(6) As String
             vals(0) = DatePicker.Text
             vals(1) = Txt1.Text

@@ -44,5 +44,65 @@ Module Module1
             Return (True)
         End If
     End Function
+    '对话框的渐变底色：淡蓝、白、蓝
+    Friend Sub jianbianP(ByVal sender As Object, ByVal e As PaintEventArgs)
+        Dim cb As New Drawing2D.ColorBlend(3)
+        cb.Colors = New Color() {Color.FromArgb(255, 238, 246, 255), Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 192, 223, 252)}
+        cb.Positions = New Single() {0.0F, 0.5F, 1.0F}
+        Dim lgb As New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.Brown, Color.FromArgb(255, 245, 217, 132))
+        lgb.InterpolationColors = cb
+        e.Graphics.FillRectangle(lgb, New RectangleF(0, 0, sender.Width, sender.Height))
+    End Sub
+    ''' <summary>
+    ''' The largest numeric code that the query's first column holds; Val reads text and NULL as 0.
+    ''' </summary>
+    Friend Function zuidabianhao(ByVal sql As String) As Integer
+        Dim zuida As Integer = 0
+        Dim cnn As New SqlConnection(ConnectionString)
+        Dim cmd As New SqlCommand(sql, cnn)
+        cnn.Open()
+        Dim dr As SqlDataReader = cmd.ExecuteReader
+        While dr.Read
+            If Not dr.IsDBNull(0) Then zuida = Math.Max(zuida, CInt(Val(dr.GetString(0))))
+        End While
+        cnn.Close()
+        cnn.Dispose()
+        Return zuida
+    End Function
+    ''' <summary>
+    ''' Lays out a dialog of a date and five item boxes below its OK and Cancel buttons, and returns
+    ''' the boxes.
+    ''' </summary>
+    Friend Function riqitiaomubuju(ByVal frm As Form, ByVal dtp As DateTimePicker, ByVal riqiming As String, ByVal tiaomuming As String) As TextBox()
+        Dim ziti As New Font("宋体", 15, FontStyle.Bold)
+        Dim backPanel As New Panel
+        frm.Controls.Add(backPanel)
+        backPanel.Bounds = New Rectangle(20, 36, frm.Width - 40, frm.Height - 38)
+        backPanel.AutoScroll = True
+        AddHandler backPanel.Paint, AddressOf jianbianP
+        AddHandler frm.Paint, AddressOf jianbianP
+        Dim biaoqian = Sub(text As String, y As Integer)
+                           Dim lab As New Label
+                           backPanel.Controls.Add(lab)
+                           lab.SetBounds(0, y, 160, 24)
+                           lab.Font = ziti
+                           lab.TextAlign = ContentAlignment.BottomRight
+                           lab.Text = text & ":"
+                           lab.BackColor = Color.Transparent
+                       End Sub
+        biaoqian(riqiming, 40)
+        backPanel.Controls.Add(dtp)
+        dtp.SetBounds(160, 40, 200, 24)
+        dtp.Font = ziti
+        Dim txt(4) As TextBox
+        For i As Integer = 0 To 4
+            biaoqian(tiaomuming & (i + 1).ToString, 110 + i * 50)
+            txt(i) = New TextBox
+            backPanel.Controls.Add(txt(i))
+            txt(i).SetBounds(160, 110 + i * 50, backPanel.Width - 300, 24)
+            txt(i).Font = ziti
+        Next
+        Return txt
+    End Function
 
 End Module

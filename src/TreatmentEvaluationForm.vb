@@ -166,8 +166,8 @@ Public Class TreatmentEvaluationForm
     End Sub
 
     Private Sub lxsave()
-        ' Nothing is written while Frmzhumianban.jibenxxshuju is empty.
-        If Frmzhumianban.jibenxxshuju <> "" Then
+        ' Nothing is written while Frmzhumianban.BasicInfoData is empty.
+        If Frmzhumianban.BasicInfoData <> "" Then
             Dim lxduice As Integer = 0
             Dim lxar(2) As String
             maxbianhao()
@@ -190,7 +190,7 @@ Public Class TreatmentEvaluationForm
                 ' An empty _importedRecord means a new record. Otherwise the row whose number came
                 ' from field 4 of the import is updated.
                 If _importedRecord = "" Then
-                    Dim dqlxbinghao As String = Frmzhumianban.dqxstiao.ToString
+                    Dim dqlxbinghao As String = Frmzhumianban.CurrentIndex.ToString
                     Dim myCnn As New SqlConnection(Module1.ConnectionString)
                     ' The VALUES list is positional, so it must match the column order of 疗效:
                     ' number, case number, date, description, rating, analysis.

@@ -529,7 +529,7 @@ Public Class chufangmiaoba
     ''' A, 6 gives herbs "^^A^^..." and doses "^^6^^...".
     ''' </summary>
     Private Sub cfsave() '处方保存
-        If Frmzhumianban.jibenxxshuju <> "" Then '如果有基本信息数据才能保存
+        If Frmzhumianban.BasicInfoData <> "" Then '如果有基本信息数据才能保存
             Dim accf As Integer = 0 '是否有处方存在
             maxbianhao() '确定最大编号
             Dim cszy(2) As String '存储处方中的药物信息
@@ -549,7 +549,7 @@ Public Class chufangmiaoba
             '首先生成处方表里所需要的内容
             If accf = 1 Then
                 If _importedPrescriptionData = "" Then
-                    Dim bingliid As String = Frmzhumianban.dqxstiao.ToString
+                    Dim bingliid As String = Frmzhumianban.CurrentIndex.ToString
                     Dim myCnn0 As New SqlConnection(ConnectionString)
                     ' Positional insert: the nine values must follow the column order of the 处方
                     ' table. The fourth argument of Add is a source-column name used only by data
