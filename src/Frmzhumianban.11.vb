@@ -41,12 +41,14 @@ Partial Public Class Frmzhumianban
         AddHandler sousuo.KeyUp, AddressOf sousuoKU
         Me.Controls.Add(Listb_ss)
         Listb_ss.SetBounds(40, 56, 300, 200)
+        Listb_ss.BringToFront()
         Listb_ss.Hide()
         AddHandler Listb_ss.SelectedIndexChanged, AddressOf Listb_ssSIC
         AddHandler Listb_ss.MouseMove, AddressOf Listb_ssMM
         AddHandler Listb_ss.MouseHover, AddressOf Listb_ssMH
         Me.Controls.Add(ItemListBox)
         ItemListBox.SetBounds(40, 56, 500, 200)
+        ItemListBox.BringToFront()
         ItemListBox.Hide()
         AddHandler ItemListBox.SelectedIndexChanged, AddressOf OnItemListSelectionChanged
         AddHandler ItemListBox.MouseMove, AddressOf OnItemListMouseMove

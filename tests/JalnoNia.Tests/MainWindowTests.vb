@@ -20,12 +20,15 @@ Public Class MainWindowTests
                 s.Main.sousuo.Text = "张"
                 Dim suggestions As ListBox = Field(s.Main, "Listb_ss")
                 Assert.True(suggestions.Visible)
+                Dim header As Control = Field(s.Main, "back_mb1")
+                Assert.True(s.Main.Controls.GetChildIndex(suggestions) < s.Main.Controls.GetChildIndex(header))
                 Assert.Equal({"张三"}, suggestions.Items.Cast(Of String)())
                 Search("B200")
                 Assert.Contains("^B200^李四^", s.Main.BasicInfoData)
                 Search("张三")
                 Dim choices As ListBox = Field(s.Main, "ItemListBox")
                 Assert.True(choices.Visible)
+                Assert.True(s.Main.Controls.GetChildIndex(choices) < s.Main.Controls.GetChildIndex(header))
                 Assert.Equal(2, choices.Items.Count)
                 Dim caseNumber As String = choices.Items(1).ToString().Split(" "c)(0)
                 choices.SelectedIndex = 1
