@@ -75,31 +75,26 @@ Module Module1
     ''' </summary>
     Friend Function riqitiaomubuju(ByVal frm As Form, ByVal dtp As DateTimePicker, ByVal riqiming As String, ByVal tiaomuming As String) As TextBox()
         Dim ziti As New Font("宋体", 15, FontStyle.Bold)
-        Dim backPanel As New Panel
-        frm.Controls.Add(backPanel)
-        backPanel.Bounds = New Rectangle(20, 36, frm.Width - 40, frm.Height - 38)
-        backPanel.AutoScroll = True
-        AddHandler backPanel.Paint, AddressOf jianbianP
         AddHandler frm.Paint, AddressOf jianbianP
         Dim biaoqian = Sub(text As String, y As Integer)
                            Dim lab As New Label
-                           backPanel.Controls.Add(lab)
-                           lab.SetBounds(0, y, 160, 24)
+                           frm.Controls.Add(lab)
+                           lab.SetBounds(20, y - 4, 160, 32)
                            lab.Font = ziti
-                           lab.TextAlign = ContentAlignment.BottomRight
+                           lab.TextAlign = ContentAlignment.MiddleRight
                            lab.Text = text & ":"
                            lab.BackColor = Color.Transparent
                        End Sub
-        biaoqian(riqiming, 40)
-        backPanel.Controls.Add(dtp)
-        dtp.SetBounds(160, 40, 200, 24)
+        biaoqian(riqiming, 76)
+        frm.Controls.Add(dtp)
+        dtp.SetBounds(180, 76, 200, 24)
         dtp.Font = ziti
         Dim txt(4) As TextBox
         For i As Integer = 0 To 4
-            biaoqian(tiaomuming & (i + 1).ToString, 110 + i * 50)
+            biaoqian(tiaomuming & (i + 1).ToString, 146 + i * 50)
             txt(i) = New TextBox
-            backPanel.Controls.Add(txt(i))
-            txt(i).SetBounds(160, 110 + i * 50, backPanel.Width - 300, 24)
+            frm.Controls.Add(txt(i))
+            txt(i).SetBounds(180, 146 + i * 50, frm.Width - 340, 24)
             txt(i).Font = ziti
         Next
         Return txt
