@@ -69,35 +69,5 @@ Module Module1
         cnn.Dispose()
         Return zuida
     End Function
-    ''' <summary>
-    ''' Lays out a dialog of a date and five item boxes below its OK and Cancel buttons, and returns
-    ''' the boxes.
-    ''' </summary>
-    Friend Function riqitiaomubuju(ByVal frm As Form, ByVal dtp As DateTimePicker, ByVal riqiming As String, ByVal tiaomuming As String) As TextBox()
-        Dim ziti As New Font("宋体", 15, FontStyle.Bold)
-        AddHandler frm.Paint, AddressOf jianbianP
-        Dim biaoqian = Sub(text As String, y As Integer)
-                           Dim lab As New Label
-                           frm.Controls.Add(lab)
-                           lab.SetBounds(20, y - 4, 160, 32)
-                           lab.Font = ziti
-                           lab.TextAlign = ContentAlignment.MiddleRight
-                           lab.Text = text & ":"
-                           lab.BackColor = Color.Transparent
-                       End Sub
-        biaoqian(riqiming, 76)
-        frm.Controls.Add(dtp)
-        dtp.SetBounds(180, 76, 200, 24)
-        dtp.Font = ziti
-        Dim txt(4) As TextBox
-        For i As Integer = 0 To 4
-            biaoqian(tiaomuming & (i + 1).ToString, 146 + i * 50)
-            txt(i) = New TextBox
-            frm.Controls.Add(txt(i))
-            txt(i).SetBounds(180, 146 + i * 50, frm.Width - 340, 24)
-            txt(i).Font = ziti
-        Next
-        Return txt
-    End Function
 
 End Module

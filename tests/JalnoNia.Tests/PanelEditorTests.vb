@@ -22,7 +22,7 @@ Public Class PanelEditorTests
                 s.Tool("zhenduan", "添 加")
                 Assert.Empty(Rows("zdsj_list"))
                 WhenShown(Of DiagnosisEditorForm)(Sub(f)
-                                                      Dim boxes() As TextBox = Field(f, "zdtxt")
+                                                      Dim boxes() As TextBox = Field(f, "tiaomutxt")
                                                       boxes(0).Text = "感冒"
                                                       boxes(2).Text = "咳嗽"
                                                       f.OK_Button.PerformClick()
@@ -31,7 +31,7 @@ Public Class PanelEditorTests
                 Assert.Single(Rows("zdsj_list"))
                 Assert.EndsWith("$感冒^咳嗽", Rows("zdsj_list")(0))
                 WhenShown(Of DiagnosisEditorForm)(Sub(f)
-                                                      Dim boxes() As TextBox = Field(f, "zdtxt")
+                                                      Dim boxes() As TextBox = Field(f, "tiaomutxt")
                                                       Assert.Equal("咳嗽", boxes(1).Text)
                                                       boxes(1).Text = "发热"
                                                       f.OK_Button.PerformClick()
@@ -73,7 +73,7 @@ Public Class PanelEditorTests
         Run(Sub()
                 s.NewPatient("D3", "赵三")
                 WhenShown(Of OrderEditorDialog)(Sub(f)
-                                                    Dim boxes() As TextBox = Field(f, "yztxt")
+                                                    Dim boxes() As TextBox = Field(f, "tiaomutxt")
                                                     boxes(0).Text = "忌生冷"
                                                     boxes(1).Text = "多饮水"
                                                     f.OK_Button.PerformClick()
@@ -81,7 +81,7 @@ Public Class PanelEditorTests
                 s.Tool("OrderBox", "添 加")
                 Assert.EndsWith("$忌生冷^多饮水", Rows("yzsj_list").Single())
                 WhenShown(Of OrderEditorDialog)(Sub(f)
-                                                    Dim boxes() As TextBox = Field(f, "yztxt")
+                                                    Dim boxes() As TextBox = Field(f, "tiaomutxt")
                                                     Assert.Equal("多饮水", boxes(1).Text)
                                                     boxes(0).Text = ""
                                                     f.OK_Button.PerformClick()
