@@ -18,9 +18,9 @@ Public Class DiagnosisEditorForm
     End Sub
 
     Private Sub DiagnosisEditorForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        buju("诊断日期", "诊断")
         OK_Button.Top = 10
         Cancel_Button.Top = 10
-        buju("诊断日期", "诊断")
         If daoruzdxg <> "" Then
             Dim d() As String = daoruzdxg.Split("$")
             daoru(d(1), d(2), d(3))

@@ -18,9 +18,9 @@ Public Class OrderEditorDialog
     End Sub
 
     Private Sub OrderEditorDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        buju("记录日期", "医嘱")
         OK_Button.Top = 10
         Cancel_Button.Top = 10
-        buju("记录日期", "医嘱")
         If daoruyzshuju <> "" Then
             Dim d() As String = daoruyzshuju.Split("$")
             daoru(d(0), d(1), d(2))
