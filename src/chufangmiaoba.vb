@@ -110,8 +110,8 @@ Public Class chufangmiaoba
         ' Creates the 30 herb slots that daoruchuf and fuzhichufang write into by index.
         chufang_buju()
         daoruchuf()
-        ' Runs after daoruchuf. When zdfuzsccf is 0 it selects the last stored prescription, which
-        ' raises cmbcffzSIC and fills the grid from that entry over what daoruchuf loaded.
+        ' Runs after daoruchuf. When zdfuzsccf is 0 and nothing was imported (a new prescription),
+        ' it selects the last stored prescription, which raises cmbcffzSIC and fills the grid from it.
         fuzhichufang()
         ' dzfpanel is added to the form only here, after the grid may already have been filled.
         diaozufangban()
@@ -773,7 +773,7 @@ Public Class chufangmiaoba
                 ' cfsj_list index, which cmbcffzSIC relies on.
                 cmbcffz.Items.Add(sy(0) & " " & sy(4))
             Next
-            If zdfuzsccf = 0 Then
+            If zdfuzsccf = 0 AndAlso _importedPrescriptionData = "" Then
                 cmbcffz.SelectedIndex = cmbcffz.Items.Count - 1
             End If
         End If

@@ -74,6 +74,27 @@ Public Class PrescriptionTests
     End Sub
 
     <Fact>
+    Public Sub EditingTheOlderOfTwoPrescriptionsShowsAndKeepsItsOwnHerbs()
+        Run(Sub()
+                AddPrescription(s, "P4")
+                WhenShown(Of chufangmiaoba)(Sub(f)
+                                                f.ClearButton.PerformClick()
+                                                Slots(f, "List_yao")(0).Text = "甘草"
+                                                f.OK_Button.PerformClick()
+                                            End Sub)
+                s.Tool("chufang", "添 加")
+                Dim older As String = Prescriptions()(0)
+                CallPrivate(Field(s.Main, "chufang"), "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 5, 5, 0))
+                WhenShown(Of chufangmiaoba)(Sub(f)
+                                                Assert.Equal({"麻黄", "桂枝"}, Slots(f, "List_yao").Take(2).Select(Function(c) c.Text))
+                                                f.OK_Button.PerformClick()
+                                            End Sub)
+                s.Tool("chufang", "修 改")
+                Assert.Equal(older, Prescriptions()(0))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ANewPrescriptionCopiesTheLastOneAndEmptiesSlotBySlot()
         Run(Sub()
                 AddPrescription(s, "P3")
