@@ -1,4 +1,5 @@
 Public Class DiagnosisEditorForm
+    Inherits RiqiTiaomuForm
     ''' <summary>
     ''' For an edit: 病历编号$诊断日期$diagnoses joined by ^$诊断编号. Empty for a new diagnosis.
     ''' </summary>
@@ -12,15 +13,8 @@ Public Class DiagnosisEditorForm
         Me.Close()
     End Sub
 
-    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
-        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.Close()
-    End Sub
-
     Private Sub DiagnosisEditorForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         buju("诊断日期", "诊断")
-        OK_Button.Top = 10
-        Cancel_Button.Top = 10
         If daoruzdxg <> "" Then
             Dim d() As String = daoruzdxg.Split("$")
             daoru(d(1), d(2), d(3))

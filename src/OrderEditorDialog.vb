@@ -1,4 +1,5 @@
 Public Class OrderEditorDialog
+    Inherits RiqiTiaomuForm
     ''' <summary>
     ''' For an edit: 记录日期$order items joined by ^$医嘱编号. Empty for a new order.
     ''' </summary>
@@ -12,15 +13,8 @@ Public Class OrderEditorDialog
         Me.Close()
     End Sub
 
-    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
-        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.Close()
-    End Sub
-
     Private Sub OrderEditorDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         buju("记录日期", "医嘱")
-        OK_Button.Top = 10
-        Cancel_Button.Top = 10
         If daoruyzshuju <> "" Then
             Dim d() As String = daoruyzshuju.Split("$")
             daoru(d(0), d(1), d(2))

@@ -3,7 +3,6 @@
 ''' the current patient, saved as one row whose items are the filled boxes joined by "^".
 ''' </summary>
 Public Class RiqiTiaomuForm
-    Inherits System.Windows.Forms.Form
     Protected DTP1 As New DateTimePicker
     Protected tiaomutxt(4) As TextBox
     ''' <summary>
@@ -13,9 +12,10 @@ Public Class RiqiTiaomuForm
 
     ''' <summary>
     ''' Lays the date and the five boxes out below the OK and Cancel buttons, with the siblings'
-    ''' bounds and gradient.
+    ''' bounds and gradient; the items' name is the dialog's text.
     ''' </summary>
     Protected Sub buju(ByVal riqiming As String, ByVal tiaomuming As String)
+        Me.Text = tiaomuming
         Me.Bounds = New Rectangle(161, 128, widb - 324, FormHeightBase - 155)
         AddHandler Me.Paint, AddressOf jianbianP
         Dim ziti As New Font("宋体", 15, FontStyle.Bold)
@@ -39,6 +39,14 @@ Public Class RiqiTiaomuForm
             tiaomutxt(i).SetBounds(180, 146 + i * 50, Me.Width - 340, 24)
             tiaomutxt(i).Font = ziti
         Next
+        ' After the dialog has its size, which moves the unanchored buttons.
+        OK_Button.Top = 10
+        Cancel_Button.Top = 10
+    End Sub
+
+    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Close()
     End Sub
 
     ''' <summary>

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class OrderEditorDialog
-    Inherits RiqiTiaomuForm
+Partial Class RiqiTiaomuForm
+    Inherits System.Windows.Forms.Form
 
     'Form 重写 Dispose，以清理组件列表。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -45,7 +45,7 @@ Partial Class OrderEditorDialog
         Me.Cancel_Button.TabIndex = 1
         Me.Cancel_Button.Text = "取消"
         '
-        'OrderEditorDialog
+        'RiqiTiaomuForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -56,11 +56,10 @@ Partial Class OrderEditorDialog
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "OrderEditorDialog"
+        Me.Name = "RiqiTiaomuForm"
         Me.Opacity = 0.88
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "医嘱"
         Me.ResumeLayout(False)
 
     End Sub
