@@ -123,9 +123,9 @@ Public Class Dayin
             pjfznunt = pjfznunt + 1
 
             ' This compares the text bottom with 90% of the panel height, which is the canvas
-            ' height set at load.
+            ' height set at load, and lengthens the canvas inside the scrolling panel.
             If (40 + pjfznunt * 40 > Panel1.Height * 0.9) Then
-                Panel1.Height = 30 + pjfznunt * 40
+                PrescriptionCanvas.Height = 30 + pjfznunt * 40
             End If
 
         End If
@@ -219,7 +219,7 @@ Public Class Dayin
             pjfznunt = pjfznunt + 1
 
             ev.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
-            ev.Graphics.DrawString(str(5) + " 剂     " + str(6) + "       " + str(4), fontjf, brushstr, PrescriptionCanvas.Width / 2 - 100, 40 + pjfznunt * 40)
+            ev.Graphics.DrawString(str(5) + " 剂     " + str(6) + "       " + str(4), fontjf, brushstr, 790 / 2 - 100, 40 + pjfznunt * 40)
 
         End If
         ' The whole prescription is printed on one page. Rows past the page bottom are not carried

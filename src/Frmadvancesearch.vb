@@ -92,7 +92,6 @@ Public Class Frmadvancesearch
         Do While reader.Read() = True
             Try
                 If reader.IsDBNull(0) Then : memory_jbxxno = "" : Else : memory_jbxxno = reader.GetString(0) : End If '序号。
-                xtbh_listb.Items.Add(memory_jbxxno)
                 jbxx(0) = memory_jbxxno
                 If reader.IsDBNull(1) Then : jbxx(1) = "" : Else : jbxx(1) = reader.GetString(1) : End If '主索引。
 
@@ -104,8 +103,6 @@ Public Class Frmadvancesearch
                 jbxx(5) = n
                 If reader.IsDBNull(3) Then : yaya = "" : Else
                     yaya = reader.GetString(3) '姓名。
-                    ' Only rows with a name get a visible entry in ListBox1.
-                    Me.ListBox1.Items.Add(yaya & " " & memory & " " & m & " " & n)
                 End If
                 jbxx(3) = yaya
                 For i = 6 To 12
@@ -127,12 +124,17 @@ Public Class Frmadvancesearch
                 For i1 = 6 To 12
                     If jbxx(i1) <> "" Then userfulhs3 += 1
                 Next
+                ' Every row that reads whole, named or not, gets its entry in all three lists at once,
+                ' so their indexes stay together.
+                xtbh_listb.Items.Add(memory_jbxxno)
+                Me.ListBox1.Items.Add(yaya & " " & memory & " " & m & " " & n)
                 If temp6 <> "" Then
                     ' Stored as "fields$count", which ListBox1_SelectedIndexChanged splits on "$".
                     listb_jbxxhs.Items.Add(temp6 & "$" & userfulhs3.ToString)
                 End If
             Catch ex As System.Exception
-                ' A row that fails to read is reported, and reading goes on with the next row.
+                ' A row that fails to read is reported and left out of all three lists, and reading
+                ' goes on with the next row.
                 MsgBox(Err.Description)
             End Try
         Loop

@@ -167,6 +167,7 @@ Public Class Frmbingli
                 kptt.SurroundColors = New Color() {Color.FromArgb(&HFFF5D984)}
             End If
             ' The labels of the two bars for today are drawn in dark blue.
+            mybrush.Dispose()
             If i > 6 And i < 9 Then
                 mybrush = New SolidBrush(Color.DarkBlue)
             Else
@@ -179,11 +180,13 @@ Public Class Frmbingli
             e.Graphics.DrawString(tjriqi(i), tuln, mybrush, ktx - 5, 300)
             '写入高度
             e.Graphics.DrawString(gaodu(i).ToString, tuln, mybrush, ktx - 5, kty - 20)
+            kptt.Dispose()
         Next
 
         ' x = 350 falls in the gap between the actual bars and the expected bars.
         e.Graphics.DrawLine(mypenb, 350, 0, 350, sender.Height)
         ' Drawn 6 px above the y = 300 baseline, the height of a bar with zero count.
         e.Graphics.DrawLine(mypenb, 20, 294, sender.Width - 20, 294)
+        tuln.Dispose() : mybrush.Dispose() : mypenb.Dispose()
     End Sub
 End Class

@@ -131,6 +131,7 @@ Partial Public Class Frmzhumianban
         If ff.ShowDialog = Windows.Forms.DialogResult.OK Then
             selbqjl()
         End If
+        ff.Dispose()
     End Sub
     Private Sub NewBasicInfoMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         sender.Tag = 2
@@ -207,7 +208,9 @@ Partial Public Class Frmzhumianban
         ' The dialog receives the current record's raw "^"-separated data.
         ff.daorushuju = BasicInfoData
         If ff.ShowDialog = Windows.Forms.DialogResult.OK Then
+            selbqjl()
         End If
+        ff.Dispose()
     End Sub
     Private Sub ModifyBasicInfoMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         sender.Tag = 2

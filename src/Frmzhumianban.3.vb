@@ -105,6 +105,8 @@ Partial Public Class Frmzhumianban
                                             Dim sourceRect As New RectangleF(0, 0, CurrentImage.Width, CurrentImage.Height)
                                             e.Graphics.DrawImage(CurrentImage, destRect, sourceRect, GraphicsUnit.Pixel)
                                             zf = zf + (ImageSize * CurrentImage.Width / CurrentImage.Height + 10)
+                                            ' Each paint decodes its own copy, so it frees it once drawn.
+                                            CurrentImage.Dispose()
                                             If yi = 0 Then
                                                 yi = 1
 

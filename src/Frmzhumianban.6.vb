@@ -118,7 +118,7 @@ Partial Public Class Frmzhumianban
                 ' Height grows by 40 px per non-empty column among 6 to 12, plus one base row.
                 ' Three filled columns give rshu 4 and a height of 75 + 160 = 235.
                 For j = 6 To 12
-                    If shaixuan_jbxx.Item(0).Item(j) <> "" Then
+                    If shaixuan_jbxx.Item(0).Item(j).ToString <> "" Then
                         rshu += 1
                     End If
                 Next
@@ -237,8 +237,8 @@ Partial Public Class Frmzhumianban
                     If reader.IsDBNull(i) Then
                         st = ""
                     Else
-                        ' GetString throws for non-string columns. The Catch reports the error and
-                        ' the loop moves on to the next row.
+                        ' GetString throws for non-string columns. The Catch drops the row's partial
+                        ' text, reports the error, and the loop moves on to the next row.
                         st = reader.GetString(i)
                         st1 += "^" + st
                     End If
@@ -258,6 +258,7 @@ Partial Public Class Frmzhumianban
                 ' list item k sits at index k+1 after Split. Example: codes A and B give "^A^B".
                 DiseaseRecordCodes += "^" + st
             Catch
+                st1 = ""
                 MsgBox(Err.Description)
             End Try
         End While
@@ -321,6 +322,7 @@ Partial Public Class Frmzhumianban
                 End If
                 _diagnosisCode += "^" + st
             Catch
+                st1 = ""
                 MsgBox(Err.Description)
             End Try
         End While
@@ -380,6 +382,7 @@ Partial Public Class Frmzhumianban
                 End If
                 bybhstr += "^" + st
             Catch
+                st1 = ""
                 MsgBox(Err.Description)
             End Try
         End While
@@ -439,6 +442,7 @@ Partial Public Class Frmzhumianban
                 End If
                 _orderCode += "^" + st
             Catch
+                st1 = ""
                 MsgBox(Err.Description)
             End Try
         End While
@@ -498,6 +502,7 @@ Partial Public Class Frmzhumianban
                 End If
                 PrescriptionCodes += "^" + st
             Catch
+                st1 = ""
                 MsgBox(Err.Description)
             End Try
         End While
@@ -557,6 +562,7 @@ Partial Public Class Frmzhumianban
                 End If
                 TherapyCodes += "^" + st
             Catch
+                st1 = ""
                 MsgBox(Err.Description)
             End Try
         End While
@@ -707,11 +713,12 @@ Partial Public Class Frmzhumianban
     End Sub
 
     ''' <summary>
-    ''' Highlights the row under the pointer. The row is e.Y \ 20, which matches only 20 px rows;
-    ''' for example, Y = 45 selects row 2.
+    ''' Highlights the row under the pointer. ps is the y within the whole list, counting the rows
+    ''' scrolled above the top, and the row is ps \ 20, which matches only 20 px rows; for example,
+    ''' Y = 45 with the list at its top selects row 2.
     ''' </summary>
     Private Sub Listb_ssMM(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        Dim ps As Integer = e.Y
+        Dim ps As Integer = e.Y + Listb_ss.TopIndex * 20
 
         If Listb_ss.Items.Count > 0 Then
             If ps \ 20 > -1 And ps \ 20 < Listb_ss.Items.Count Then

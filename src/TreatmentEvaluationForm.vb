@@ -169,11 +169,11 @@ Public Class TreatmentEvaluationForm
         ' Nothing is written while Frmzhumianban.BasicInfoData is empty.
         If Frmzhumianban.BasicInfoData <> "" Then
             Dim lxduice As Integer = 0
-            Dim lxar(2) As String
+            Dim lxar() As String = {"", "", ""}
             maxbianhao()
             lxar(0) = lxtxt.Text
             lxar(2) = lxtxt2.Text
-            ' If no button is checked, lxar(1) stays Nothing, which VB compares equal to "".
+            ' If no button is checked, lxar(1) stays "", and the rating is saved empty.
             For a = 0 To 4 Step 1
                 If pjlist.Item(a).Checked = True Then
                     lxar(1) = pjlist.Item(a).Text

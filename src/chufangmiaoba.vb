@@ -348,9 +348,9 @@ Public Class chufangmiaoba
             Case Keys.Left
                 List_yao(ji).Focus()
             Case Keys.Right
-                ' Right goes to the next herb box in the same row. From column 3 it wraps to
-                ' column 0 of that row, so 7 goes to 4.
-                If (ji Mod 4) < 3 Then
+                ' Right goes to the next herb box in the same row. From column 3, or from the last
+                ' slot of a shorter row, it wraps to column 0 of that row, so 7 goes to 4 and 29 to 28.
+                If (ji Mod 4) < 3 AndAlso ji + 1 < List_yao.Count Then
                     List_yao(ji + 1).Focus()
                 Else
                     Dim nyao As Integer = ji - (ji Mod 4)

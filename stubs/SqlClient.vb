@@ -138,13 +138,15 @@ Namespace Global.System.Data.SqlClient
         End Sub
 
         ''' <summary>
-        ''' The same command for SQLite: T-SQL it lacks rewritten, parameters bound by name.
+        ''' The same command for SQLite: T-SQL it lacks rewritten, parameters bound by name. As SQL
+        ''' Server does, a parameter whose value is Nothing (not DBNull) counts as not supplied.
         ''' </summary>
         Friend Function ToSqlite() As SqliteCommand
             Dim text As String = Regex.Replace(CommandText, "^\s*delete\s+(?!from\s)", "delete from ", RegexOptions.IgnoreCase)
             Dim command As New SqliteCommand(text, Connection.Sqlite)
             For Each parameter As SqlParameter In Parameters.List
-                command.Parameters.Add(New SqliteParameter(parameter.ParameterName, If(parameter.Value, DBNull.Value)))
+                If parameter.Value Is Nothing Then Throw New InvalidOperationException("The parameterized query expects the parameter '" & parameter.ParameterName & "', which was not supplied.")
+                command.Parameters.Add(New SqliteParameter(parameter.ParameterName, parameter.Value))
             Next
             Return command
         End Function

@@ -35,6 +35,23 @@ Public Class MainWindowTests
                 Assert.Contains("^" & caseNumber & "^张三^", s.Main.BasicInfoData)
                 Assert.Equal(caseNumber, Scalar("select 病历号 from 基本信息 where 系统编号=@p0", s.Main.CurrentIndex.ToString()))
                 Assert.False(choices.Visible)
+                ' A patient whose optional columns are NULL, and twelve more than the list shows.
+                Scalar("insert into 基本信息 (系统编号, 病历号, 姓名) values ('900', 'N900', '郑九')")
+                For i As Integer = 1 To 12
+                    Scalar("insert into 基本信息 values(@p0,'',@p1,'冯','女','30','','','','','','','','')", (910 + i).ToString(), "Q" & i.ToString("00"))
+                Next
+                s.NewPatient("A102", "王二")
+                Search("N900")
+                Assert.Equal(900, s.Main.CurrentIndex)
+                Assert.Contains("^N900^郑九^", s.Main.BasicInfoData)
+                s.Main.sousuo.Text = "Q"
+                Assert.Equal(12, suggestions.Items.Count)
+                suggestions.TopIndex = 2
+                Dim top As Integer = suggestions.TopIndex
+                Assert.True(top > 0)
+                CallPrivate(s.Main, "Listb_ssMM", suggestions, New MouseEventArgs(MouseButtons.None, 0, 5, 5, 0))
+                Assert.Equal(top, suggestions.SelectedIndex)
+                Assert.Equal(suggestions.Items(top), s.Main.sousuo.Text)
             End Sub)
     End Sub
 
@@ -65,6 +82,20 @@ Public Class MainWindowTests
                 Assert.Equal(0L, Scalar("select count(*) from 基本信息 where 系统编号=@p0", id))
                 Assert.Equal(0L, Scalar("select count(*) from 病情记录 where 病历编号=@p0", id))
                 Assert.Equal("", s.Main.BasicInfoData)
+                ' 修改 with no patient found saves a new one, which shows none of the last one's records.
+                s.NewPatient("C301", "王七")
+                WhenShown(Of MedicalRecordForm)(Sub(f) f.OK_Button.PerformClick())
+                s.Tool("ConditionRecordBox", "添 加")
+                Search("无此人")
+                WhenShown(Of BasicInfoForm)(Sub(f)
+                                                Dim boxes As ArrayList = Field(f, "jbxxtxtb_list")
+                                                boxes(0).Text = "C302"
+                                                boxes(1).Text = "王八"
+                                                f.OK_Button.PerformClick()
+                                            End Sub)
+                Click(s.Main.BasicInfoBox.Controls(1))
+                Assert.Contains("^C302^王八^", s.Main.BasicInfoData)
+                Assert.Empty(CType(Field(s.Main, "bqjlsj_list"), ListBox).Items)
             End Sub)
     End Sub
 

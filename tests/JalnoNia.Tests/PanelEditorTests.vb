@@ -127,6 +127,20 @@ Public Class PanelEditorTests
                                                       End Sub)
                 s.Tool("EffectBox", "修 改")
                 Assert.EndsWith("^好转^良好^咳止", Rows("lxsj_list").Single())
+                ' A result without a rating is saved and edited with an empty one.
+                WhenShown(Of TreatmentEvaluationForm)(Sub(f)
+                                                          CType(Field(f, "lxtxt"), TextBox).Text = "未评"
+                                                          f.OK_Button.PerformClick()
+                                                      End Sub)
+                s.Tool("EffectBox", "添 加")
+                Assert.EndsWith("^未评^^", Rows("lxsj_list")(1))
+                hover(CInt(bounds.Items(0)) + 5)
+                WhenShown(Of TreatmentEvaluationForm)(Sub(f)
+                                                          CType(Field(f, "lxtxt2"), TextBox).Text = "再看"
+                                                          f.OK_Button.PerformClick()
+                                                      End Sub)
+                s.Tool("EffectBox", "修 改")
+                Assert.EndsWith("^未评^^再看", Rows("lxsj_list")(1))
             End Sub)
     End Sub
 End Class

@@ -47,6 +47,7 @@ Public Class PrescriptionTests
                                                 yao(1).Text = "不在药库"
                                                 Assert.Equal("", CType(Field(f, "Labelcf"), Label).Text)
                                                 Assert.Equal("", Slots(f, "List_ji")(1).Text)
+                                                CallPrivate(f, "Txt_jiKeyDown", Slots(f, "List_ji")(29), New KeyEventArgs(Keys.Right))
                                                 f.Cancel_Button.PerformClick()
                                             End Sub)
                 s.Tool("chufang", "添 加")
@@ -128,6 +129,23 @@ Public Class PrescriptionTests
                 preview.Btnprint.PerformClick()
                 Application.DoEvents()
                 Assert.Empty(problems)
+                ' A full prescription (30 herbs, 8 rows) lengthens the canvas of a short preview, and
+                ' prints within the page from a wide one.
+                Dim herbs As String = String.Join("^", Enumerable.Range(1, 30).Select(Function(i) "药" & i))
+                preview.PrescriptionText = "2026年12月15日$" & herbs & "$" & String.Join("^", Enumerable.Repeat("6", 30)) & "$" & String.Join("^", Enumerable.Repeat("", 30)) & "$温服$5$1日/剂"
+                preview.Panel1.Height = 400
+                preview.PrescriptionCanvas.Size = New Size(1800, 360)
+                Using bmp As New Bitmap(1800, 600)
+                    preview.PrescriptionCanvas.DrawToBitmap(bmp, New Rectangle(Point.Empty, bmp.Size))
+                End Using
+                Assert.Equal(400, preview.Panel1.Height)
+                Assert.Equal(470, preview.PrescriptionCanvas.Height)
+                Using page As New Bitmap(1800, 600), g As Graphics = Graphics.FromImage(page)
+                    g.Clear(Color.White)
+                    CallPrivate(preview, "PrintText2", Nothing, New Printing.PrintPageEventArgs(g, New Rectangle(0, 0, 1800, 600), New Rectangle(0, 0, 1800, 600), New Printing.PageSettings()))
+                    Assert.All(Enumerable.Range(805, 995), Sub(x) Assert.Equal(Color.White.ToArgb(), page.GetPixel(x, 455).ToArgb()))
+                End Using
+                preview.Close()
             End Sub)
     End Sub
 End Class

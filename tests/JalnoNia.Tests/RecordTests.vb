@@ -33,6 +33,17 @@ Public Class RecordTests
                 Answer(DialogResult.OK)
                 s.Tool("ConditionRecordBox", "删 除")
                 Assert.Empty(Records())
+                ' A row that fails to read partway (a number where text is read) leaves nothing in the
+                ' next row's item.
+                Dim id As String = s.Main.CurrentIndex.ToString()
+                Scalar("drop table 病情记录")
+                Scalar("create table 病情记录 (病历编号, 记录日期, 主诉, 本次病情, 现病史, 既往病史 integer, 症状体征, 辅助检查, 图片, 病情编号)")
+                Scalar("insert into 病情记录 values(@p0,'d1','a','b','c',5,'e','f','','98')", id)
+                Scalar("insert into 病情记录 values(@p0,'d2','g','','','','','','','99')", id)
+                Dim reported As List(Of String) = Answer(DialogResult.OK)
+                CallPrivate(s.Main, "chabqjl", id)
+                Assert.Single(reported)
+                Assert.Equal({id & "^d2^g^^^^^^"}, Records())
             End Sub)
     End Sub
 

@@ -9,6 +9,7 @@ Public Class SearchTests
     <Fact>
     Public Sub AdvancedSearchListsTheMatchesAndLoadsThePickedPatient()
         Run(Sub()
+                Scalar("insert into 基本信息 (系统编号, 病历号) values ('90', 'S0')")
                 s.NewPatient("S1", "周一")
                 s.NewPatient("S2", "周二")
                 Dim picked As Integer = s.Main.CurrentIndex
@@ -26,6 +27,8 @@ Public Class SearchTests
                 Assert.False(search.C1.Checked)
                 search.Btnchaxun.PerformClick()
                 Assert.Equal(CInt(Scalar("select count(*) from 基本信息")), search.ListBox1.Items.Count)
+                search.ListBox1.SelectedIndex = search.ListBox1.Items.IndexOf("周二 S2 女 0")
+                Assert.Equal(picked, s.Main.CurrentIndex)
             End Sub)
     End Sub
 
