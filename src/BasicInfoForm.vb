@@ -160,6 +160,7 @@ Public Class BasicInfoForm
 
         lgb.InterpolationColors = cb
         e.Graphics.FillRectangle(lgb, rectf)
+        lgb.Dispose()
     End Sub
     Private Sub neirPanelP(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         Dim rectf As New RectangleF(0, 0, sender.Width, sender.Height)
@@ -172,6 +173,7 @@ Public Class BasicInfoForm
 
         lgb.InterpolationColors = cb
         e.Graphics.FillRectangle(lgb, rectf)
+        lgb.Dispose()
     End Sub
     Dim bcjbxx As String = ""
     Private Sub baocun()

@@ -110,6 +110,7 @@ Public Class CauseTriggerForm
         Dim lgb As New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.Brown, Color.FromArgb(255, 245, 217, 132))
         lgb.InterpolationColors = cb
         e.Graphics.FillRectangle(lgb, rectf)
+        lgb.Dispose()
     End Sub
     Private Sub CauseTriggerForm_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Dim rectf As New RectangleF(0, 0, sender.Width, sender.Height)
@@ -119,6 +120,7 @@ Public Class CauseTriggerForm
         Dim lgb As New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.Brown, Color.FromArgb(255, 245, 217, 132))
         lgb.InterpolationColors = cb
         e.Graphics.FillRectangle(lgb, rectf)
+        lgb.Dispose()
     End Sub
 
     Private Sub savebyyy()

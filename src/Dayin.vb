@@ -127,8 +127,10 @@ Public Class Dayin
             If (40 + pjfznunt * 40 > Panel1.Height * 0.9) Then
                 PrescriptionCanvas.Height = 30 + pjfznunt * 40
             End If
+            brushstr.Dispose() : fontjf.Dispose() : fonttitle.Dispose()
 
         End If
+        myPen.Dispose() : myPen2.Dispose()
     End Sub
     Private Sub Btnprint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btnprint.Click
         print_zx()
@@ -139,6 +141,7 @@ Public Class Dayin
             Dim pd As New System.Drawing.Printing.PrintDocument()
             AddHandler pd.PrintPage, AddressOf PrintText2
             pd.Print()
+            pd.Dispose()
         Catch ex As Exception
             MessageBox.Show("Sorry--there is a problem printing", ex.ToString)
         End Try
@@ -220,8 +223,10 @@ Public Class Dayin
 
             ev.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
             ev.Graphics.DrawString(str(5) + " 剂     " + str(6) + "       " + str(4), fontjf, brushstr, 790 / 2 - 100, 40 + pjfznunt * 40)
+            brushstr.Dispose() : fontjf.Dispose() : fonttitle.Dispose()
 
         End If
+        myPen2.Dispose()
         ' The whole prescription is printed on one page. Rows past the page bottom are not carried
         ' over.
         ev.HasMorePages = False

@@ -23,6 +23,7 @@ Public Class Frmadvancesearch
         Dim lgb As New System.Drawing.Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.Brown, Color.FromArgb(&HFFF5D984))
         lgb.InterpolationColors = cb
         e.Graphics.FillRectangle(lgb, r)
+        lgb.Dispose()
     End Sub
 
     Private Sub Btnchaxun_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Btnchaxun.Click

@@ -29,6 +29,7 @@ Public Class Frmbingli
         myBrush.InterpolationColors = gradientBlend
         '用笔刷填充矩形区域
         e.Graphics.FillRectangle(myBrush, tempRect)
+        myBrush.Dispose()
     End Sub
     Private Sub binglitongji()
         '医案数

@@ -114,6 +114,7 @@ Partial Public Class Frmzhumianban
         End If
         ' This is called at the end of every paint, even when no data was drawn.
         PbsizeChange(1)
+        pen.Dispose() : linearGradientBrush1.Dispose() : b1.Dispose() : b2.Dispose() : f.Dispose()
     End Sub
     '按钮
     Private Sub NewBasicInfoClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -176,6 +177,7 @@ Partial Public Class Frmzhumianban
             Case 0
                 p2 = New PointF(0, 0)
                 p1 = New PointF(0, sender.Height)
+                linearGradientBrush1.Dispose()
                 linearGradientBrush1 = New LinearGradientBrush( _
                                   p2, p1, Color.White, _
                                   Color.FromArgb(255, 192, 223, 252))
@@ -199,6 +201,8 @@ Partial Public Class Frmzhumianban
         e.Graphics.FillRectangle(linearGradientBrush1, r)
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(str, Me.font1, strForntColor, fontXS, 4)
+        linearGradientBrush1.Dispose()
+        If sender.Tag = 0 Then strForntColor.Dispose()
     End Sub
 
 
@@ -251,6 +255,7 @@ Partial Public Class Frmzhumianban
             Case 0
                 p2 = New PointF(0, 0)
                 p1 = New PointF(0, sender.Height)
+                linearGradientBrush1.Dispose()
                 linearGradientBrush1 = New LinearGradientBrush( _
                                   p2, p1, Color.White, _
                                   Color.FromArgb(255, 192, 223, 252))
@@ -271,6 +276,8 @@ Partial Public Class Frmzhumianban
         e.Graphics.FillRectangle(linearGradientBrush1, r)
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(str, Me.font1, strForntColor, fontXS, 4)
+        linearGradientBrush1.Dispose()
+        If sender.Tag = 0 Then strForntColor.Dispose()
     End Sub
 
     Private Sub ansc_jbMC(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -338,6 +345,7 @@ Partial Public Class Frmzhumianban
             Case 0
                 p2 = New PointF(0, 0)
                 p1 = New PointF(0, sender.Height)
+                linearGradientBrush1.Dispose()
                 linearGradientBrush1 = New LinearGradientBrush( _
                                   p2, p1, Color.White, _
                                   Color.FromArgb(255, 192, 223, 252))
@@ -358,6 +366,8 @@ Partial Public Class Frmzhumianban
         e.Graphics.FillRectangle(linearGradientBrush1, r)
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(str, Me.font1, strForntColor, fontXS, 4)
+        linearGradientBrush1.Dispose()
+        If sender.Tag = 0 Then strForntColor.Dispose()
     End Sub
 
 #End Region

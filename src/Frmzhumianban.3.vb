@@ -139,6 +139,7 @@ Partial Public Class Frmzhumianban
             End If
 
         End If
+        a.Dispose() : a1.Dispose() : b.Dispose() : mybrush.Dispose() : mybrush2.Dispose()
 
 
     End Sub

@@ -50,6 +50,7 @@ Partial Public Class Frmzhumianban
                 ' Swapping the end points puts white at the top for the normal look.
                 zd = New Drawing.PointF(0, 0)
                 qd = New Drawing.PointF(0, sender.Height)
+                myLgBrush.Dispose()
                 myLgBrush = New Drawing2D.LinearGradientBrush(zd, qd, Drawing.Color.White, Drawing.Color.FromArgb(255, 192, 223, 252))
                 mypx = New Drawing.SolidBrush(Drawing.Color.FromArgb(255, 89, 102, 214))
             Case btmuzhuangtai.悬停
@@ -71,6 +72,8 @@ Partial Public Class Frmzhumianban
         e.Graphics.FillRectangle(myLgBrush, mrxj)
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(mynr, Me.font1, mypx, mybc, 4)
+        myLgBrush.Dispose()
+        If sender.Tag = btmuzhuangtai.正常 Then mypx.Dispose()
     End Sub
     ''' <summary>
     ''' Paints the causes-and-triggers panel and sets its height to fit the entries. It also refills
@@ -170,6 +173,7 @@ Partial Public Class Frmzhumianban
                 End If
             End If
         End If
+        pen.Dispose() : mrxj.Dispose() : mypB.Dispose() : mypB1.Dispose()
     End Sub
     ''添加病因
     Private Sub CauseButtonMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -224,6 +228,7 @@ Partial Public Class Frmzhumianban
             Case btmuzhuangtai.正常
                 zd = New Drawing.PointF(0, 0)
                 qd = New Drawing.PointF(0, sender.Height)
+                myLgBrush.Dispose()
                 myLgBrush = New Drawing2D.LinearGradientBrush(zd, qd, Drawing.Color.White, Drawing.Color.FromArgb(255, 245, 217, 132))
                 mypx = New Drawing.SolidBrush(Drawing.Color.Brown)
             Case btmuzhuangtai.悬停
@@ -240,6 +245,8 @@ Partial Public Class Frmzhumianban
         e.Graphics.FillRectangle(myLgBrush, mrxj)
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(mynr, Me.font1, mypx, mybc, 4)
+        myLgBrush.Dispose()
+        If sender.Tag = btmuzhuangtai.正常 Then mypx.Dispose()
     End Sub
 #End Region
 
@@ -322,6 +329,7 @@ Partial Public Class Frmzhumianban
                 End If
             End If
         End If
+        pen.Dispose() : mrxj.Dispose() : mypB.Dispose() : mypB1.Dispose()
     End Sub
     ''添加医嘱
     Private Sub OrderButtonMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)

@@ -22,6 +22,7 @@ Partial Public Class Frmzhumianban
         cbl.Positions = {0, 0.5F, 1}
         Select Case sender.Tag
             Case 0
+                lgbs.Dispose()
                 lgbs = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.White, Color.FromArgb(255, 192, 223, 252))
                 bs = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
             Case 1
@@ -42,6 +43,8 @@ Partial Public Class Frmzhumianban
         e.Graphics.FillRectangle(lgbs, statRect)
         e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(btnName, font1, bs, btnNamex, 4)
+        lgbs.Dispose()
+        If sender.Tag = 0 Then bs.Dispose()
     End Sub
     '*******处方*******
     Private Sub chufangP(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -206,6 +209,7 @@ xcxh:
         cbl.Positions = {0, 0.5F, 1}
         Select Case sender.Tag
             Case 0
+                lgbs.Dispose()
                 lgbs = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.White, Color.FromArgb(255, 245, 217, 132))
                 bs = New SolidBrush(Color.Brown)
             Case 1
@@ -222,6 +226,8 @@ xcxh:
         e.Graphics.FillRectangle(lgbs, statRect)
         e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(btnName, font1, bs, btnNamex, 4)
+        lgbs.Dispose()
+        If sender.Tag = 0 Then bs.Dispose()
     End Sub
     '******疗效********
     Private Sub EffectPaint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)

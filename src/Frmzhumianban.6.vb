@@ -24,6 +24,7 @@ Partial Public Class Frmzhumianban
         blend.Positions = New Single() {0.0F, 0.5F, 1.0F}
         Select Case sender.Tag
             Case 0
+                lbrs.Dispose()
                 lbrs = New LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.White, Color.FromArgb(255, 192, 223, 252))
                 brs = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
             Case 1
@@ -45,6 +46,8 @@ Partial Public Class Frmzhumianban
         e.Graphics.FillRectangle(lbrs, rect)
         e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(str, font1, brs, CSng(strX), 4)
+        lbrs.Dispose()
+        If sender.Tag = 0 Then brs.Dispose()
     End Sub
 
     ''' <summary>

@@ -534,6 +534,7 @@ Partial Public Class Frmzhumianban
                 p1 = New PointF(0, 0)
                 p2 = p1
                 p3 = New PointF(0, sender.Height)
+                linearBrush.Dispose()
                 linearBrush = New System.Drawing.Drawing2D.LinearGradientBrush(p1, p3, Color.White, Color.FromArgb(255, 245, 217, 132))
                 brush = New SolidBrush(Color.Brown)
 
@@ -568,6 +569,8 @@ Partial Public Class Frmzhumianban
         e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
         ' Uses font1 and a fixed y of 4 rather than the label's Font and TextAlign.
         e.Graphics.DrawString(s1, font1, brush, x1, 4)
+        linearBrush.Dispose()
+        If sender.Tag = 0 Then brush.Dispose()
 
 
     End Sub

@@ -99,6 +99,7 @@ Partial Public Class Frmzhumianban
                 ' blue at the bottom.
                 PointF2 = New PointF(0.0F, 0.0F)
                 PointF1 = New PointF(0.0F, CSng(sender.Height))
+                lg.Dispose()
                 lg = New Drawing2D.LinearGradientBrush(PointF2, PointF1, Color.White, Color.FromArgb(255, 192, 223, 252))
                 textBrush = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
 
@@ -134,6 +135,8 @@ Partial Public Class Frmzhumianban
         e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
         ' Text is drawn 4 pixels from the top, starting at X = sss.
         e.Graphics.DrawString(jjj, Me.font1, textBrush, CSng(sss), CSng(4.0F))
+        lg.Dispose()
+        If sender.Tag = 0 Then textBrush.Dispose()
     End Sub
     Private Sub zhenduanME(ByVal sender As Object, ByVal e As EventArgs)
     End Sub
@@ -266,6 +269,7 @@ Partial Public Class Frmzhumianban
             Case 0
                 PointF2 = New PointF(0.0F, 0.0F)
                 PointF1 = New PointF(0.0F, CSng(sender.Height))
+                lg.Dispose()
                 lg = New Drawing2D.LinearGradientBrush(PointF2, PointF1, Color.White, Color.FromArgb(255, 245, 217, 132))
                 textBrush = New SolidBrush(Color.Brown)
 
@@ -296,6 +300,8 @@ Partial Public Class Frmzhumianban
         e.Graphics.FillRectangle(lg, grect)
         e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(jjj, Me.font1, textBrush, CSng(sss), CSng(4.0F))
+        lg.Dispose()
+        If sender.Tag = 0 Then textBrush.Dispose()
     End Sub
     Private Sub bingyinME(ByVal sender As Object, ByVal e As EventArgs)
     End Sub

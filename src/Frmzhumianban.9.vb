@@ -27,6 +27,7 @@ Partial Public Class Frmzhumianban
         End With
         Select Case sender.Tag
             Case 0 'MouseOut状态
+                linearBrush2.Dispose()
                 linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, CSng(sender.Height)), _
                                                         Color.White, Color.FromArgb(255, 192, 223, 252))
                 fontBrush = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
@@ -52,6 +53,8 @@ Partial Public Class Frmzhumianban
         '绘制采变后的文本
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(wbzfc, font1, fontBrush, zwsp, 4)
+        linearBrush2.Dispose()
+        If sender.Tag = 0 Then fontBrush.Dispose()
     End Sub
     Private Sub YizhuMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
 
@@ -210,6 +213,7 @@ Partial Public Class Frmzhumianban
         End With
         Select Case sender.Tag
             Case 0 'MouseOut状态
+                linearBrush2.Dispose()
                 linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, CSng(sender.Height)), _
                                                         Color.White, Color.FromArgb(255, 245, 217, 132))
                 fontBrush = New SolidBrush(Color.Brown)
@@ -232,6 +236,8 @@ Partial Public Class Frmzhumianban
         '绘制采变后的文本
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(wbzfc, font1, fontBrush, zwsp, 4)
+        linearBrush2.Dispose()
+        If sender.Tag = 0 Then fontBrush.Dispose()
     End Sub
     Private Sub chufangME(ByVal sender As Object, ByVal e As System.EventArgs)
 
@@ -367,6 +373,7 @@ Partial Public Class Frmzhumianban
         End With
         Select Case sender.Tag
             Case 0 'MouseOut状态
+                linearBrush2.Dispose()
                 linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, CSng(sender.Height)), _
                                                         Color.White, Color.FromArgb(255, 192, 223, 252))
                 fontBrush = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
@@ -389,6 +396,8 @@ Partial Public Class Frmzhumianban
         '绘制采变后的文本
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(wbzfc, font1, fontBrush, zwsp, 4)
+        linearBrush2.Dispose()
+        If sender.Tag = 0 Then fontBrush.Dispose()
     End Sub
     Private Sub LiaoxiaoMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
 

@@ -67,6 +67,7 @@ Public Class MedicalRecordForm
         Dim linearBrush As New LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.Brown, Color.FromArgb(255, 245, 217, 132))
         linearBrush.InterpolationColors = blend
         e.Graphics.FillRectangle(linearBrush, rect)
+        linearBrush.Dispose()
     End Sub
     Private Sub MedicalRecordForm_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Dim rect As New RectangleF(0, 0, sender.Width, sender.Height)
@@ -78,6 +79,7 @@ Public Class MedicalRecordForm
         Dim linearBrush As New LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.Brown, Color.FromArgb(255, 245, 217, 132))
         linearBrush.InterpolationColors = blend
         e.Graphics.FillRectangle(linearBrush, rect)
+        linearBrush.Dispose()
 
     End Sub
     Private Sub ChuanSJ() Handles OK_Button.Click

@@ -151,6 +151,7 @@ Public Class TreatmentEvaluationForm
                                                          Color.Brown, Color.FromArgb(255, 245, 217, 132))
         xpywync.InterpolationColors = thndxywyc
         e.Graphics.FillRectangle(xpywync, xywynyc)
+        xpywync.Dispose()
     End Sub
     Private Sub TreatmentEvaluationForm_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Dim xywynyc As New RectangleF(0.0F, 0.0F, sender.Width, sender.Height)
@@ -163,6 +164,7 @@ Public Class TreatmentEvaluationForm
                                                          Color.Brown, Color.FromArgb(255, 245, 217, 132))
         xpywync.InterpolationColors = thndxywyc
         e.Graphics.FillRectangle(xpywync, xywynyc)
+        xpywync.Dispose()
     End Sub
 
     Private Sub lxsave()

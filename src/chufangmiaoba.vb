@@ -152,6 +152,7 @@ Public Class chufangmiaoba
         ' top, white in the middle, blue at the bottom.
         myfillBrush.InterpolationColors = myblend
         e.Graphics.FillRectangle(myfillBrush, imageRectangle)
+        myfillBrush.Dispose()
     End Sub
     Private Sub chufangmiaoba_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseClick
         ' A click on the form hides the popup only in mode 0, as qbsrbtnC does.
@@ -170,6 +171,7 @@ Public Class chufangmiaoba
         Dim myfillBrush As New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.Brown, Color.FromArgb(255, 245, 217, 132))
         myfillBrush.InterpolationColors = myblend
         e.Graphics.FillRectangle(myfillBrush, imageRectangle)
+        myfillBrush.Dispose()
     End Sub
     Private Sub biaotou()
         Dim biaotoufont As New Font("宋体", 16, FontStyle.Bold)
@@ -1039,6 +1041,7 @@ Public Class chufangmiaoba
         For a = 0 To 6
             e.Graphics.DrawLine(mypen1, 0, 37 + (36 * a), 252, 37 + (36 * a))
         Next
+        mypen.Dispose() : mypen1.Dispose()
     End Sub
     Private Sub Btndel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btndel.Click
         ' Clears the slot last focused, whether that was its herb box or its dose box. The button
