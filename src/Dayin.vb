@@ -56,7 +56,7 @@ Public Class Dayin
             Dim linetop As Integer = 70
 
             e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
-            e.Graphics.DrawString("姓名:" + CurrentItemName + "  性别:" + CurrentGender + "  年龄:" + CurrentAgeGroup + "  病历号:" + CurrentCaseHistory + "   处方日期：" + str(0), fontjf, brushstr, linelett, linetop)
+            e.Graphics.DrawString("姓名:" + CurrentPatientName + "  性别:" + CurrentGender + "  年龄:" + CurrentAge + "  病历号:" + CurrentCaseNumber + "   处方日期：" + str(0), fontjf, brushstr, linelett, linetop)
 
             Dim pjfznunt As Integer = 2
 
@@ -170,7 +170,7 @@ Public Class Dayin
             Dim linetop As Integer = 70
 
             ev.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
-            ev.Graphics.DrawString("姓名:" + CurrentItemName + "  性别:" + CurrentGender + "  年龄:" + CurrentAgeGroup + "  病历号:" + CurrentCaseHistory + "   处方日期：" + str(0), fontjf, brushstr, linelett, linetop)
+            ev.Graphics.DrawString("姓名:" + CurrentPatientName + "  性别:" + CurrentGender + "  年龄:" + CurrentAge + "  病历号:" + CurrentCaseNumber + "   处方日期：" + str(0), fontjf, brushstr, linelett, linetop)
 
             Dim pjfznunt As Integer = 2
 

@@ -1,7 +1,7 @@
 Public Class Frmhuanyin
 
     Dim labsys As New Label
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Frmhuanyin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.DoubleBuffered = True
         Me.BackgroundImage = System.Drawing.Image.FromFile(Application.StartupPath + "/hy02.png")
 

@@ -33,10 +33,10 @@ Public Partial Class Frmlogin
         adp.Fill(yonghu)
         Return yonghu.Tables(0)
     End Function
-    Private Sub Frmmain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Frmlogin_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Application.ExitThread()
     End Sub
-    Private Sub Frmmain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub Frmlogin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.BackgroundImage = System.Drawing.Image.FromFile(Application.StartupPath + "/login02.png")
         qd01 = Image.FromFile(Application.StartupPath + "/qd01.png")
         qd02 = Image.FromFile(Application.StartupPath + "/qd02.png")
@@ -46,8 +46,8 @@ Public Partial Class Frmlogin
         Dim backbmp As New Bitmap(tmpbmp)
         tmpbmp.Dispose()
         backmb = backbmp
-        ScreenImageOne = Image.FromFile(Application.StartupPath + "/ss01.jpg")
-        ScreenImageTwo = Image.FromFile(Application.StartupPath + "/ss02.jpg")
+        OrnamentImage1 = Image.FromFile(Application.StartupPath + "/ss01.jpg")
+        OrnamentImage2 = Image.FromFile(Application.StartupPath + "/ss02.jpg")
         headanniu01(0) = Image.FromFile(Application.StartupPath + "/an01.jpg")
         headanniu02(0) = Image.FromFile(Application.StartupPath + "/an01-2.jpg")
         headanniu01(1) = Image.FromFile(Application.StartupPath + "/an02.jpg")

@@ -66,7 +66,7 @@ Partial Public Class Frmzhumianban
 
         ' The current-patient values are cleared on every paint, so they only hold what the last
         ' paint found in BasicInfoData. An empty BasicInfoData leaves them all empty.
-        CurrentItemName = "" : CurrentCaseHistory = "" : CurrentAgeGroup = "" : CurrentGender = ""
+        CurrentPatientName = "" : CurrentCaseNumber = "" : CurrentAge = "" : CurrentGender = ""
         If BasicInfoData <> "" Then
             ' Data fields are separated by "^" and field names by ",". Name i labels value i, so
             ' both lists must keep the same order.
@@ -86,16 +86,16 @@ Partial Public Class Frmzhumianban
                         Select Case i
                             Case 1
                                 x1 = 20 : h1 = 65
-                                CurrentCaseHistory = sqjibesx(1)
+                                CurrentCaseNumber = sqjibesx(1)
                             Case 2
                                 x1 = 210 : h1 = 65
-                                CurrentItemName = sqjibesx(2)
+                                CurrentPatientName = sqjibesx(2)
                             Case 3
                                 x1 = 360 : h1 = 65
                                 CurrentGender = sqjibesx(3)
                             Case 4
                                 x1 = 470 : h1 = 65
-                                CurrentAgeGroup = sqjibesx(4)
+                                CurrentAge = sqjibesx(4)
                             Case 0
                                 x1 = 620 : h1 = 65
                             ' Fields 1 to 4 share the first row at y=65 and field 0 sits at its
@@ -208,7 +208,7 @@ Partial Public Class Frmzhumianban
 
     Private Sub ModifyBasicInfoClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         Dim ff As New BasicInfoForm
-        _importToggled = True
+        _modifyToggled = True
         ' The dialog receives the current record's raw "^"-separated data.
         ff.daorushuju = BasicInfoData
         If ff.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -221,7 +221,7 @@ Partial Public Class Frmzhumianban
         sender.refresh()
     End Sub
     Private Sub ModifyBasicInfoMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        If _importToggled Then
+        If _modifyToggled Then
             sender.Tag = 0
         Else
             sender.Tag = 1
@@ -287,7 +287,7 @@ Partial Public Class Frmzhumianban
                     "提醒", MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.OK Then
             ' The stored records are deleted first. The two views are then updated by hand to
             ' match.
-            DeleteDiseaseRecords(CurrentIndex.ToString)
+            DeletePatientRecords(CurrentIndex.ToString)
             BasicInfoData = "" : selejbxx("") : Me.sousuo.Text = ""
             ' Find searches the current Sort column, so the sort must be "系统编号" before the lookup.
             ' Find returns -1 when no row matches, and then the delete is skipped.

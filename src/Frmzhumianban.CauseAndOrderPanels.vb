@@ -180,7 +180,7 @@ Partial Public Class Frmzhumianban
         Dim dsmb2 As New CauseTriggerForm
         ' Set before the modal dialog opens. CauseButtonMouseUp reads it to pick the normal look
         ' over hover.
-        _causeAddPending = True
+        IsCauseDialogOpen = True
         If dsmb2.ShowDialog = Windows.Forms.DialogResult.OK Then
             ' The data is reloaded before the repaint so bingyinP measures the new entries and
             ' resizes the panel.
@@ -195,7 +195,7 @@ Partial Public Class Frmzhumianban
         sender.refresh()
     End Sub
     Private Sub CauseButtonMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        If _causeAddPending Then
+        If IsCauseDialogOpen Then
             sender.Tag = btmuzhuangtai.正常
         Else
             sender.Tag = btmuzhuangtai.悬停
@@ -336,7 +336,7 @@ Partial Public Class Frmzhumianban
         Dim dsmb2 As New OrderEditorDialog
         ' Set before the modal dialog opens. OrderButtonMouseUp reads it to pick the normal look
         ' over hover.
-        _isEditingPrescription = True
+        IsOrderDialogOpen = True
         If dsmb2.ShowDialog = Windows.Forms.DialogResult.OK Then
             ' The data is reloaded before the repaint so OrderPaint lays out and sizes the panel
             ' from the new text.
@@ -351,7 +351,7 @@ Partial Public Class Frmzhumianban
         sender.refresh()
     End Sub
     Private Sub OrderButtonMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        If _isEditingPrescription Then
+        If IsOrderDialogOpen Then
             sender.Tag = btmuzhuangtai.正常
         Else
             sender.Tag = btmuzhuangtai.悬停

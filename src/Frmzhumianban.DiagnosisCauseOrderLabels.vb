@@ -210,7 +210,7 @@ Partial Public Class Frmzhumianban
                 Dim zdxj As New CauseTriggerForm
                 ' The flag is set before the dialog opens and is not reset here, whether the
                 ' dialog is confirmed or cancelled.
-                Me._causeAddPending = True
+                Me.IsCauseDialogOpen = True
                 If zdxj.ShowDialog() = DialogResult.OK Then
                     chabingyin(Me.CurrentIndex.ToString())
                     Me.bingyin.Refresh()
@@ -367,7 +367,7 @@ Partial Public Class Frmzhumianban
             Case "添 加"
                 Dim zdxj As New OrderEditorDialog
                 ' Set before the dialog opens and not cleared here on either result.
-                Me._isEditingPrescription = True
+                Me.IsOrderDialogOpen = True
                 If zdxj.ShowDialog() = DialogResult.OK Then
                     chayizhu(Me.CurrentIndex.ToString())
                     Me.OrderBox.Refresh()

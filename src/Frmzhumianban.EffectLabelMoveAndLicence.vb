@@ -4,7 +4,7 @@ Imports System.IO
 Partial Public Class Frmzhumianban
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnCornerListMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub OnEffectRecordMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         Dim dingbuzhi As Integer
         Dim i As Integer
         Dim gaodu As Integer
@@ -16,13 +16,13 @@ Partial Public Class Frmzhumianban
                     For j As Integer = 0 To 2
                         Me.TherapyToolLabels(j).Top = dingbuzhi
                     Next
-                    Me._lastCornerIndex = 0
+                    Me._effectSelectedIndex = 0
                 Else
                     If e.Y <= gaodu And e.Y >= EffectListBox.Items(i - 1) Then
                         For j As Integer = 0 To 2
                             Me.TherapyToolLabels(j).Top = dingbuzhi + EffectListBox.Items(i - 1)
                         Next
-                        Me._lastCornerIndex = i
+                        Me._effectSelectedIndex = i
                         Exit For
                     End If
                 End If
@@ -31,7 +31,7 @@ Partial Public Class Frmzhumianban
             For j As Integer = 0 To 2
                 Me.TherapyToolLabels(j).Top = dingbuzhi
             Next
-            Me._lastCornerIndex = 0
+            Me._effectSelectedIndex = 0
         ElseIf EffectListBox.Items.Count = 0 Then
             For j As Integer = 0 To 2
                 Me.TherapyToolLabels(j).Top = dingbuzhi

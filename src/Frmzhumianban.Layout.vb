@@ -80,7 +80,7 @@ Partial Public Class Frmzhumianban
         addmianban(bingyin, mbkuan, AddressOf bingyinP, AddressOf bingyinMM, AddressOf bingyinC)
         addmianban(OrderBox, mbkuan, AddressOf OrderPaint, AddressOf YizhuMouseMove, AddressOf ShowOrdersTab)
         addmianban(chufang, mbkuan, AddressOf chufangP, AddressOf chufangMM, AddressOf chufangC)
-        addmianban(EffectBox, mbkuan, AddressOf EffectPaint, AddressOf OnCornerListMouseMove, AddressOf ShowEffectTab)
+        addmianban(EffectBox, mbkuan, AddressOf EffectPaint, AddressOf OnEffectRecordMouseMove, AddressOf ShowEffectTab)
         BasicInfoBox.Top = 20
         PbsizeChange(1)
         '基本信息的新建、修改、删除按钮

@@ -5,7 +5,7 @@ Partial Public Class Frmzhumianban
     ''' Paints a tool label from its Tag: 0 is normal, 1 is hover and 2 is pressed. Any other Tag
     ''' keeps the brown gradient and white text set up first.
     ''' </summary>
-    Private Sub PaintGradientLabel3(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub OrderLabelPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         Dim fontBrush As Brush
         Dim ColorBends As Drawing2D.ColorBlend
         Dim wbzfc As String
@@ -105,19 +105,19 @@ Partial Public Class Frmzhumianban
         End If
 
     End Sub
-    Private Sub Label4MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PrescriptionLabelMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Tag 1 selects the hover colours in the paint handler, and Refresh repaints at once.
         sender.Tag = 1
         sender.Refresh()
     End Sub
 
-    Private Sub Label4MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PrescriptionLabelMouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Tag 0 restores the normal look, including after a click has set it to 2.
         sender.Tag = 0
         sender.Refresh()
     End Sub
 
-    Private Sub Label4Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PrescriptionLabelClick(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Tag 2 and Refresh run before the dialog opens, so the pressed look is drawn while the
         ' dialog is modal. Tag stays 2 until MouseLeave sets it back to 0.
         sender.Tag = 2
@@ -147,7 +147,7 @@ Partial Public Class Frmzhumianban
                         If cfsj_list.Items.Count > _prescriptionToolIndex Then '判断当前点击的病情记录是否已经存在于处方病情列表中，存在即进行操作
                             Dim cfmb As New chufangmiaoba
                             ' The dialog receives the list text and the code joined with "$".
-                            cfmb._importedPrescriptionData = cfsj_list.Items(_prescriptionToolIndex) & "$" & cfsj_zb(_prescriptionToolIndex)
+                            cfmb.ImportedPrescription = cfsj_list.Items(_prescriptionToolIndex) & "$" & cfsj_zb(_prescriptionToolIndex)
                             If cfmb.ShowDialog() = DialogResult.OK Then
                                 chachuf(CurrentIndex.ToString)
                                 chufang.Refresh()
@@ -191,9 +191,9 @@ Partial Public Class Frmzhumianban
 
     End Sub
     ''' <summary>
-    ''' Same states as PaintGradientLabel3, with the brown-and-yellow set of colours.
+    ''' Same states as OrderLabelPaint, with the brown-and-yellow set of colours.
     ''' </summary>
-    Private Sub PaintGradientLabel4(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub PrescriptionLabelPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         Dim fontBrush As Brush
         Dim ColorBends As Drawing2D.ColorBlend
         Dim wbzfc As String
@@ -284,17 +284,17 @@ Partial Public Class Frmzhumianban
         End If
 
     End Sub
-    Private Sub Label5MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub EffectLabelMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
         sender.Tag = 1
         sender.Refresh()
     End Sub
 
-    Private Sub Label5MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub EffectLabelMouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
         sender.Tag = 0
         sender.Refresh()
     End Sub
 
-    Private Sub Label5Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub EffectLabelClick(ByVal sender As Object, ByVal e As System.EventArgs)
         sender.Tag = 2
         sender.Refresh()
         Select Case sender.Text
@@ -316,14 +316,14 @@ Partial Public Class Frmzhumianban
                     ' then codes split on "^".
                     lxsj = TherapyCodes.Remove(0, 1)
                     Dim lxsj_zb() As String = lxsj.Split("^"c)
-                    ' _lastCornerIndex picks the row in both lists, so they must be in the same
+                    ' _effectSelectedIndex picks the row in both lists, so they must be in the same
                     ' order.
-                    If _lastCornerIndex < lxsj_zb.Count Then
-                        If lxsj_list.Items.Count > _lastCornerIndex Then
+                    If _effectSelectedIndex < lxsj_zb.Count Then
+                        If lxsj_list.Items.Count > _effectSelectedIndex Then
                             Dim lxmb As New TreatmentEvaluationForm
                             ' Unlike the prescription edit, the list text and the code are joined
                             ' with "^" here.
-                            lxmb._importedRecord = lxsj_list.Items(_lastCornerIndex) & "^" & lxsj_zb(_lastCornerIndex)
+                            lxmb.ImportedRecord = lxsj_list.Items(_effectSelectedIndex) & "^" & lxsj_zb(_effectSelectedIndex)
                             If lxmb.ShowDialog() = DialogResult.OK Then
                                 chaliaoxiao(CurrentIndex.ToString)
                                 EffectBox.Refresh()
@@ -338,10 +338,10 @@ Partial Public Class Frmzhumianban
                 If TherapyCodes <> "" Then
                     lxsj = TherapyCodes.Remove(0, 1)
                     Dim lxsj_zb() As String = lxsj.Split("^"c)
-                    If _lastCornerIndex < lxsj_zb.Count Then
+                    If _effectSelectedIndex < lxsj_zb.Count Then
                         If MessageBox.Show("确定要删除当前病情记录吗？", "提示信息！", _
                             MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.OK Then
-                            dellx(lxsj_zb(_lastCornerIndex))
+                            dellx(lxsj_zb(_effectSelectedIndex))
                             chaliaoxiao(CurrentIndex.ToString)
                             EffectBox.Refresh()
                             Me.Refresh()
@@ -351,9 +351,9 @@ Partial Public Class Frmzhumianban
         End Select
     End Sub
     ''' <summary>
-    ''' Same drawing as PaintGradientLabel3, with the same blue colours.
+    ''' Same drawing as OrderLabelPaint, with the same blue colours.
     ''' </summary>
-    Private Sub PaintGradientLabel5(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub EffectLabelPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         Dim fontBrush As Brush
         Dim ColorBends As Drawing2D.ColorBlend
         Dim wbzfc As String

@@ -86,7 +86,7 @@ Partial Public Class Frmzhumianban
     ''' code strings. Each delete opens its own connection and commits on its own, so a failure
     ''' partway leaves the earlier deletions in place.
     ''' </summary>
-    Private Sub DeleteDiseaseRecords(ByVal str As String)
+    Private Sub DeletePatientRecords(ByVal str As String)
         DeleteBasicInfo(str)
 
         Dim x As Integer = 0
@@ -297,7 +297,7 @@ Partial Public Class Frmzhumianban
                 .ForeColor = Color.Brown
             End With
 
-            AddHandler lblgjt.MouseEnter, AddressOf OnDiagnosisToolMouseEnter
+            AddHandler lblgjt.MouseEnter, AddressOf DiagnosisLabelMouseEnter
             AddHandler lblgjt.MouseLeave, AddressOf DiagnosisLabelMouseLeave
             AddHandler lblgjt.Click, AddressOf DiagnosisLabelClick
             AddHandler lblgjt.Paint, AddressOf DiagnosisLabelPaint
@@ -340,7 +340,7 @@ Partial Public Class Frmzhumianban
             AddHandler lblgjt.MouseEnter, AddressOf OrderLabelMouseEnter
             AddHandler lblgjt.MouseLeave, AddressOf OrderLabelMouseLeave
             AddHandler lblgjt.Click, AddressOf OrderLabelClick
-            AddHandler lblgjt.Paint, AddressOf PaintGradientLabel3
+            AddHandler lblgjt.Paint, AddressOf OrderLabelPaint
         Next
 
         ' This has to come after the loops that use index 3 for "图 片". Only the prescription row
@@ -361,10 +361,10 @@ Partial Public Class Frmzhumianban
                 .ForeColor = Color.Brown
             End With
 
-            AddHandler lblgjt.MouseEnter, AddressOf Label4MouseEnter
-            AddHandler lblgjt.MouseLeave, AddressOf Label4MouseLeave
-            AddHandler lblgjt.Click, AddressOf Label4Click
-            AddHandler lblgjt.Paint, AddressOf PaintGradientLabel4
+            AddHandler lblgjt.MouseEnter, AddressOf PrescriptionLabelMouseEnter
+            AddHandler lblgjt.MouseLeave, AddressOf PrescriptionLabelMouseLeave
+            AddHandler lblgjt.Click, AddressOf PrescriptionLabelClick
+            AddHandler lblgjt.Paint, AddressOf PrescriptionLabelPaint
         Next
 
         For i = 0 To 2
@@ -381,10 +381,10 @@ Partial Public Class Frmzhumianban
                 .ForeColor = Color.Brown
             End With
 
-            AddHandler lblgjt.MouseEnter, AddressOf Label5MouseEnter
-            AddHandler lblgjt.MouseLeave, AddressOf Label5MouseLeave
-            AddHandler lblgjt.Click, AddressOf Label5Click
-            AddHandler lblgjt.Paint, AddressOf PaintGradientLabel5
+            AddHandler lblgjt.MouseEnter, AddressOf EffectLabelMouseEnter
+            AddHandler lblgjt.MouseLeave, AddressOf EffectLabelMouseLeave
+            AddHandler lblgjt.Click, AddressOf EffectLabelClick
+            AddHandler lblgjt.Paint, AddressOf EffectLabelPaint
         Next
     End Sub
 
@@ -633,7 +633,7 @@ Partial Public Class Frmzhumianban
         End If
     End Sub
 
-    Private Sub OnDiagnosisToolMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DiagnosisLabelMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
         sender.Tag = 1
         sender.Refresh()
     End Sub

@@ -47,7 +47,7 @@ Partial Public Class Frmzhumianban
     Public BasicInfoData As String = ""
     Dim _basicInfoToggled As Boolean = False
     Dim _sectionCode3 As String = "H,1,A,"
-    Dim _importToggled As Boolean = False
+    Dim _modifyToggled As Boolean = False
     Dim _sectionCode4 As String = "1,N,G,"
     Dim _deleteToggled As Boolean = False
     Dim _numberSegment4 As Integer = 3
@@ -67,8 +67,8 @@ Partial Public Class Frmzhumianban
     Dim IsDiagnosisDialogOpen As Boolean = False
     Dim _maxRows As Integer = 9
     Dim _sectionCode7 As String = "T,U,A,N"
-    Dim _causeAddPending As Boolean = False
-    Dim _isEditingPrescription As Boolean = False
+    Dim IsCauseDialogOpen As Boolean = False
+    Dim IsOrderDialogOpen As Boolean = False
     Dim _orderData As String = ""
     Dim fontjf As New Font("宋体", 12)
     Dim IsPrescriptionEditing As Boolean = False
@@ -118,7 +118,7 @@ Partial Public Class Frmzhumianban
     Dim _causeSelectedIndex As Integer = 0 '病因的功能底卡的当前卡
     Dim _orderSelectedIndex As Integer = 0 '医嘱的功能底卡的当前卡
     Dim _prescriptionToolIndex As Integer = 0 '处方的功能底卡的当前卡
-    Dim _lastCornerIndex As Integer = 0 '疗效的功能底卡的当前卡
+    Dim _effectSelectedIndex As Integer = 0 '疗效的功能底卡的当前卡
     Dim _cpuCodeA As String = "BFEBFBFF"
     Dim _cpuCodeB As String = "0001067"
 
@@ -187,8 +187,8 @@ Partial Public Class Frmzhumianban
     End Sub
 
     Private Sub Frmmain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        _ornamentImage1 = ScreenImageOne
-        _ornamentImage2 = ScreenImageTwo
+        _ornamentImage1 = OrnamentImage1
+        _ornamentImage2 = OrnamentImage2
         miaobaback = backmb
         zitishezhi()
         ' Width is measured against a 1449-pixel base, so a 1920-wide window gives about 1.325 and
@@ -196,7 +196,7 @@ Partial Public Class Frmzhumianban
         _scaleRatio = Me.Width / 1449
         ' CInt rounds to the nearest whole number and halves go to the even one, so 1.325 and
         ' 0.943 both become 1 while 2.5 becomes 2.
-        SelectedLevel = CInt(_scaleRatio)
+        LayoutScale = CInt(_scaleRatio)
         miaob_buju()
         addgongjutiao()
         ' The licence check runs only when more than 10 basic-info rows exist. With 10 or fewer

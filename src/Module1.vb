@@ -2,8 +2,8 @@ Imports System.Data.SqlClient
 Imports System.Data.SqlTypes
 Module Module1
     Public backmb As Image
-    Public ScreenImageOne As Image
-    Public ScreenImageTwo As Image
+    Public OrnamentImage1 As Image
+    Public OrnamentImage2 As Image
     Public GuideImage As Image
     Public GuideImageHover As Image
     ''' <summary>
@@ -27,10 +27,10 @@ Module Module1
     Public shaixuan_yk As DataView
     Public ExtraCount As Integer = 0
     Public ZsyzText As String = ""
-    Public SelectedLevel As Integer = 0
-    Public CurrentItemName As String = "", CurrentAgeGroup As String = "", CurrentGender As String = ""
-    Public CurrentCaseHistory As String = ""
-    Public PrescriptionText As String = "", FrequencyText As String = ""
+    Public LayoutScale As Integer = 0
+    Public CurrentPatientName As String = "", CurrentAge As String = "", CurrentGender As String = ""
+    Public CurrentCaseNumber As String = ""
+    Public PrescriptionSettings As String = "", FrequencyText As String = ""
     Public TreatmentText As String = ""
     '检查控件是否为空，如果为空，返回错误信息
     Friend Function checkempty(ByVal strtext As String) As Boolean

@@ -8,7 +8,7 @@ Public Class TreatmentEvaluationForm
     Dim pjlist As New ArrayList
     Dim lxtxt2 As New TextBox
     Dim maxbh As Integer = 0
-    Public _importedRecord As String = ""
+    Public ImportedRecord As String = ""
     Dim dqlxbh As String = ""
 
 
@@ -189,9 +189,9 @@ Public Class TreatmentEvaluationForm
                 End If
             Next
             If lxduice = 1 Then
-                ' An empty _importedRecord means a new record. Otherwise the row whose number came
+                ' An empty ImportedRecord means a new record. Otherwise the row whose number came
                 ' from field 4 of the import is updated.
-                If _importedRecord = "" Then
+                If ImportedRecord = "" Then
                     Dim dqlxbinghao As String = Frmzhumianban.CurrentIndex.ToString
                     Dim myCnn As New SqlConnection(Module1.ConnectionString)
                     ' The VALUES list is positional, so it must match the column order of 疗效:
@@ -269,8 +269,8 @@ Public Class TreatmentEvaluationForm
     ''' fields.
     ''' </summary>
     Private Sub daorulx()
-        If _importedRecord <> "" Then
-            Dim arr() As String = _importedRecord.Split("^")
+        If ImportedRecord <> "" Then
+            Dim arr() As String = ImportedRecord.Split("^")
             DTP1.Text = arr(0)
             dqlxbh = arr(4)
             lxtxt.Text = arr(1)

@@ -22,9 +22,9 @@ Public Class chufangmiaoba
         While thisReader.Read()
             Try
                 If thisReader.IsDBNull(0) Then
-                    PrescriptionText = ""
+                    PrescriptionSettings = ""
                 Else
-                    PrescriptionText = thisReader.GetString(0)
+                    PrescriptionSettings = thisReader.GetString(0)
                 End If
             Catch ex As Exception
                 MsgBox(Err.Description)
@@ -38,14 +38,14 @@ Public Class chufangmiaoba
     Dim zdfuzsccf As Integer = 0
     Dim zfmbyd As Integer = 0
     ''' <summary>
-    ''' PrescriptionText is comma-separated: field 0 zdtz, field 1 zdfuzsccf, field 2 zfmbyd. Val
+    ''' PrescriptionSettings is comma-separated: field 0 zdtz, field 1 zdfuzsccf, field 2 zfmbyd. Val
     ''' turns a non-numeric field into 0. Example: "1,0,1" gives 1, 0, 1. A missing field, or an
     ''' empty string, leaves the earlier value, which is 0 on first load.
     ''' </summary>
     Public Sub shezhicf()
-        If PrescriptionText <> "" Then
+        If PrescriptionSettings <> "" Then
             Dim sy() As String
-            sy = PrescriptionText.Split(",")
+            sy = PrescriptionSettings.Split(",")
             zdtz = Val(sy(0))
             If sy.Count > 1 Then
                 zdfuzsccf = Val(sy(1))
@@ -73,10 +73,10 @@ Public Class chufangmiaoba
     Private fontname3 As String = "楷体_GB2312" '汉字-楷体
     Private fontname2 As String = "Arial" '英文语言
     ''' <summary>
-    ''' Computed from SelectedLevel when the form is created.
+    ''' Computed from LayoutScale when the form is created.
     ''' </summary>
-    Private ttop As Single = 180 * SelectedLevel '处方部分上间距
-    Private tleft As Single = 60 * SelectedLevel '处方部分左间距
+    Private ttop As Single = 180 * LayoutScale '处方部分上间距
+    Private tleft As Single = 60 * LayoutScale '处方部分左间距
     Private twidth As Single = 120 '输入药箱的宽度
     Private tinterspac As Single = 3 '宽
     Private theight As Single = 30 '高
@@ -89,7 +89,7 @@ Public Class chufangmiaoba
     Private fuzhi As Integer = 0
     Private cfzt As Integer = 0 '当前处方重复状态
     Private maxbh As Integer = 0 '当前数据库中最大编号
-    Public _importedPrescriptionData As String = "" '导入处方数据
+    Public ImportedPrescription As String = "" '导入处方数据
     Private dqcfbh As String = "" '导入处方编号
     Private yaots As Integer = 0 '当前药在数据库中的位置
     Private jiliangs As String = "" '中药的剂量串
@@ -178,8 +178,8 @@ Public Class chufangmiaoba
         ' 添加姓名、病历号文本
         Me.Controls.Add(Labxmblh)
         With Labxmblh
-            .Bounds = New Rectangle(tleft, ttop - (70 * SelectedLevel), 300, 26)
-            .Text = "姓名：" & CurrentItemName & "   病历号：" & CurrentCaseHistory
+            .Bounds = New Rectangle(tleft, ttop - (70 * LayoutScale), 300, 26)
+            .Text = "姓名：" & CurrentPatientName & "   病历号：" & CurrentCaseNumber
             .AutoSize = True
             .TextAlign = ContentAlignment.BottomCenter
             .Font = biaotoufont
@@ -191,7 +191,7 @@ Public Class chufangmiaoba
         With xuarxmblh
             .Text = "处方日期："
             .Font = biaotoufont
-            .Bounds = New Rectangle(tleft + 360 * SelectedLevel, ttop - (70 * SelectedLevel), 100, 26)
+            .Bounds = New Rectangle(tleft + 360 * LayoutScale, ttop - (70 * LayoutScale), 100, 26)
             .AutoSize = True
             .TextAlign = ContentAlignment.BottomLeft
             .BackColor = Color.Transparent
@@ -199,7 +199,7 @@ Public Class chufangmiaoba
         ' 添加处方日期DATEPICKER
         Me.Controls.Add(DTPzy)
         With DTPzy
-            .Bounds = New Rectangle(tleft + 470 * SelectedLevel, ttop - (76 * SelectedLevel), 260, 31)
+            .Bounds = New Rectangle(tleft + 470 * LayoutScale, ttop - (76 * LayoutScale), 260, 31)
             .Font = biaotoufont
             .BringToFront()
             .Format = DateTimePickerFormat.Custom
@@ -550,7 +550,7 @@ Public Class chufangmiaoba
             Next
             '首先生成处方表里所需要的内容
             If accf = 1 Then
-                If _importedPrescriptionData = "" Then
+                If ImportedPrescription = "" Then
                     Dim bingliid As String = Frmzhumianban.CurrentIndex.ToString
                     Dim myCnn0 As New SqlConnection(ConnectionString)
                     ' Positional insert: the nine values must follow the column order of the 处方
@@ -641,9 +641,9 @@ Public Class chufangmiaoba
         ' 5 dose count, 6 usage, 7 prescription number. Fields 1 to 3 start with "^", which is
         ' removed before splitting. Needs at least eight fields, at most 30 herbs, and dose and
         ' note lists no shorter than the herb list.
-        If _importedPrescriptionData <> "" Then
+        If ImportedPrescription <> "" Then
             Dim dr() As String
-            dr = _importedPrescriptionData.Split("$")
+            dr = ImportedPrescription.Split("$")
             dqcfbh = dr(7)
             DTPzy.Text = dr(0)
             dr(1) = dr(1).Remove(0, 1)
@@ -775,7 +775,7 @@ Public Class chufangmiaoba
                 ' cfsj_list index, which cmbcffzSIC relies on.
                 cmbcffz.Items.Add(sy(0) & " " & sy(4))
             Next
-            If zdfuzsccf = 0 AndAlso _importedPrescriptionData = "" Then
+            If zdfuzsccf = 0 AndAlso ImportedPrescription = "" Then
                 cmbcffz.SelectedIndex = cmbcffz.Items.Count - 1
             End If
         End If

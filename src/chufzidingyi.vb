@@ -4,10 +4,10 @@ Public Class chufzidingyi
     Dim shezhistr As String = ""
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         Me.DialogResult = Windows.Forms.DialogResult.OK
-        ' saveshezhi must run before PrescriptionText is overwritten, because savecfshezhi reads
+        ' saveshezhi must run before PrescriptionSettings is overwritten, because savecfshezhi reads
         ' its old value to choose between update and insert.
         saveshezhi()
-        PrescriptionText = shezhistr
+        PrescriptionSettings = shezhistr
         Me.Close()
     End Sub
 
@@ -39,9 +39,9 @@ Public Class chufzidingyi
         savecfshezhi()
     End Sub
     Private Sub savecfshezhi()
-        ' An empty PrescriptionText means there is no 处方设置 row yet, so a row is inserted.
+        ' An empty PrescriptionSettings means there is no 处方设置 row yet, so a row is inserted.
         ' Otherwise the existing row is updated.
-        If PrescriptionText <> "" Then
+        If PrescriptionSettings <> "" Then
             Dim myCnnS As New SqlConnection(ConnectionString)
             Dim myCmdS As New SqlCommand("update 设置 set 设置信息=@shezhixinxi where 设置类型=@shezhileixing", myCnnS)
             myCmdS.Parameters.AddWithValue("@shezhileixing", "处方设置")
@@ -75,10 +75,10 @@ Public Class chufzidingyi
         Panel1.Focus()
     End Sub
     Private Sub daorusz()
-        If PrescriptionText <> "" Then
+        If PrescriptionSettings <> "" Then
             ' The Count checks below let a shorter stored string load. Fields that are missing or
             ' are not "0"/"1" keep the designer defaults.
-            Dim cfsztborray() As String = PrescriptionText.Split(",")
+            Dim cfsztborray() As String = PrescriptionSettings.Split(",")
             Select Case cfsztborray(0)
                 Case "0"
                     JumpToNextDrugRadio.Checked = True

@@ -114,7 +114,7 @@ Public Class PanelEditorTests
                 Next
                 Assert.Equal(2, Rows("lxsj_list").Length)
                 Dim bounds As ListBox = Field(s.Main, "EffectListBox")
-                Dim hover = Sub(y As Integer) CallPrivate(s.Main, "OnCornerListMouseMove", s.Main, New MouseEventArgs(MouseButtons.None, 0, 100, y, 0))
+                Dim hover = Sub(y As Integer) CallPrivate(s.Main, "OnEffectRecordMouseMove", s.Main, New MouseEventArgs(MouseButtons.None, 0, 100, y, 0))
                 hover(CInt(bounds.Items(0)) + 5)
                 Answer(DialogResult.OK)
                 s.Tool("EffectBox", "删 除")
