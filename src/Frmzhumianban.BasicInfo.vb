@@ -135,25 +135,25 @@ Partial Public Class Frmzhumianban
         ff.Dispose()
     End Sub
     Private Sub NewBasicInfoMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        sender.Tag = 2
+        sender.Tag = btmuzhuangtai.按下
         sender.refresh()
     End Sub
     Private Sub NewBasicInfoMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         ' Once the click handler has set the flag, releasing the button shows the normal style
         ' instead of the hover style.
         If _basicInfoToggled Then
-            sender.Tag = 0
+            sender.Tag = btmuzhuangtai.正常
         Else
-            sender.Tag = 1
+            sender.Tag = btmuzhuangtai.悬停
         End If
         sender.refresh()
     End Sub
     Private Sub NewBasicInfoMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
-        sender.Tag = 1
+        sender.Tag = btmuzhuangtai.悬停
         sender.refresh()
     End Sub
     Private Sub NewBasicInfoMouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
-        sender.Tag = 0
+        sender.Tag = btmuzhuangtai.正常
         sender.refresh()
     End Sub
     Private Sub NewBasicInfoPaint(ByVal sender As Object, ByVal e As PaintEventArgs)
@@ -174,7 +174,7 @@ Partial Public Class Frmzhumianban
         ' Tag holds the button state: 0 is normal, 1 is hover and 2 is pressed. Any other value
         ' keeps the brown gradient and white text set above.
         Select Case sender.Tag
-            Case 0
+            Case btmuzhuangtai.正常
                 p2 = New PointF(0, 0)
                 p1 = New PointF(0, sender.Height)
                 linearGradientBrush1.Dispose()
@@ -182,14 +182,14 @@ Partial Public Class Frmzhumianban
                                   p2, p1, Color.White, _
                                   Color.FromArgb(255, 192, 223, 252))
                 strForntColor = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
-            Case 1
+            Case btmuzhuangtai.悬停
                 linearGradientBrush1.InterpolationColors = cb
                 strForntColor = Brushes.Orange
                 ' On hover the middle space is removed ("新 建" becomes "新建"), and the x offset
                 ' moves from 20 to 24 to place the shorter text.
                 str = str.Remove(1, 1)
                 fontXS = 24
-            Case 2
+            Case btmuzhuangtai.按下
                 ' When pressed, white moves from the middle of the blend to the top.
                 cb.Colors = New Color() {Color.FromArgb(255, 255, 255, 255), _
                                     Color.FromArgb(255, 238, 246, 255), _
@@ -202,7 +202,7 @@ Partial Public Class Frmzhumianban
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(str, Me.font1, strForntColor, fontXS, 4)
         linearGradientBrush1.Dispose()
-        If sender.Tag = 0 Then strForntColor.Dispose()
+        If sender.Tag = btmuzhuangtai.正常 Then strForntColor.Dispose()
     End Sub
 
 
@@ -217,23 +217,23 @@ Partial Public Class Frmzhumianban
         ff.Dispose()
     End Sub
     Private Sub ModifyBasicInfoMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        sender.Tag = 2
+        sender.Tag = btmuzhuangtai.按下
         sender.refresh()
     End Sub
     Private Sub ModifyBasicInfoMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         If _modifyToggled Then
-            sender.Tag = 0
+            sender.Tag = btmuzhuangtai.正常
         Else
-            sender.Tag = 1
+            sender.Tag = btmuzhuangtai.悬停
         End If
         sender.refresh()
     End Sub
     Private Sub ModifyBasicInfoMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
-        sender.Tag = 1
+        sender.Tag = btmuzhuangtai.悬停
         sender.refresh()
     End Sub
     Private Sub ModifyBasicInfoMouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
-        sender.Tag = 0
+        sender.Tag = btmuzhuangtai.正常
         sender.refresh()
     End Sub
     Private Sub ModifyBasicInfoPaint(ByVal sender As Object, ByVal e As PaintEventArgs)
@@ -252,7 +252,7 @@ Partial Public Class Frmzhumianban
                              Color.FromArgb(255, 192, 223, 252)}
         cb.Positions = New Single() {0.0F, 0.5F, 1.0F}
         Select Case sender.Tag
-            Case 0
+            Case btmuzhuangtai.正常
                 p2 = New PointF(0, 0)
                 p1 = New PointF(0, sender.Height)
                 linearGradientBrush1.Dispose()
@@ -260,12 +260,12 @@ Partial Public Class Frmzhumianban
                                   p2, p1, Color.White, _
                                   Color.FromArgb(255, 192, 223, 252))
                 strForntColor = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
-            Case 1
+            Case btmuzhuangtai.悬停
                 linearGradientBrush1.InterpolationColors = cb
                 strForntColor = Brushes.Orange
                 str = str.Remove(1, 1)
                 fontXS = 24
-            Case 2
+            Case btmuzhuangtai.按下
                 cb.Colors = New Color() {Color.FromArgb(255, 255, 255, 255), _
                                     Color.FromArgb(255, 238, 246, 255), _
                              Color.FromArgb(255, 192, 223, 252)}
@@ -277,7 +277,7 @@ Partial Public Class Frmzhumianban
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(str, Me.font1, strForntColor, fontXS, 4)
         linearGradientBrush1.Dispose()
-        If sender.Tag = 0 Then strForntColor.Dispose()
+        If sender.Tag = btmuzhuangtai.正常 Then strForntColor.Dispose()
     End Sub
 
     Private Sub ansc_jbMC(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -307,23 +307,23 @@ Partial Public Class Frmzhumianban
         End If
     End Sub
     Private Sub ansc_jbMD(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        sender.Tag = 2
+        sender.Tag = btmuzhuangtai.按下
         sender.refresh()
     End Sub
     Private Sub ansc_jbMU(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         If _deleteToggled Then
-            sender.Tag = 0
+            sender.Tag = btmuzhuangtai.正常
         Else
-            sender.Tag = 1
+            sender.Tag = btmuzhuangtai.悬停
         End If
         sender.refresh()
     End Sub
     Private Sub ansc_jbME(ByVal sender As Object, ByVal e As System.EventArgs)
-        sender.Tag = 1
+        sender.Tag = btmuzhuangtai.悬停
         sender.refresh()
     End Sub
     Private Sub ansc_jbML(ByVal sender As Object, ByVal e As System.EventArgs)
-        sender.Tag = 0
+        sender.Tag = btmuzhuangtai.正常
         sender.refresh()
     End Sub
     Private Sub ansc_jbP(ByVal sender As Object, ByVal e As PaintEventArgs)
@@ -342,7 +342,7 @@ Partial Public Class Frmzhumianban
                              Color.FromArgb(255, 192, 223, 252)}
         cb.Positions = New Single() {0.0F, 0.5F, 1.0F}
         Select Case sender.Tag
-            Case 0
+            Case btmuzhuangtai.正常
                 p2 = New PointF(0, 0)
                 p1 = New PointF(0, sender.Height)
                 linearGradientBrush1.Dispose()
@@ -350,12 +350,12 @@ Partial Public Class Frmzhumianban
                                   p2, p1, Color.White, _
                                   Color.FromArgb(255, 192, 223, 252))
                 strForntColor = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
-            Case 1
+            Case btmuzhuangtai.悬停
                 linearGradientBrush1.InterpolationColors = cb
                 strForntColor = Brushes.Orange
                 str = str.Remove(1, 1)
                 fontXS = 24
-            Case 2
+            Case btmuzhuangtai.按下
                 cb.Colors = New Color() {Color.FromArgb(255, 255, 255, 255), _
                                     Color.FromArgb(255, 238, 246, 255), _
                              Color.FromArgb(255, 192, 223, 252)}
@@ -367,7 +367,7 @@ Partial Public Class Frmzhumianban
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(str, Me.font1, strForntColor, fontXS, 4)
         linearGradientBrush1.Dispose()
-        If sender.Tag = 0 Then strForntColor.Dispose()
+        If sender.Tag = btmuzhuangtai.正常 Then strForntColor.Dispose()
     End Sub
 
 #End Region

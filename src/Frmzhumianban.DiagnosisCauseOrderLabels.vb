@@ -13,14 +13,14 @@ Partial Public Class Frmzhumianban
 
     Private Sub DiagnosisLabelMouseLeave(ByVal sender As Object, ByVal e As EventArgs)
         ' Leaving the button restores the normal look, even after a click.
-        sender.Tag = 0
+        sender.Tag = btmuzhuangtai.正常
         sender.Refresh()
     End Sub
     Private Sub DiagnosisLabelClick(ByVal sender As Object, ByVal e As EventArgs)
 
         ' The pressed state is painted now with Refresh, before the modal dialog blocks the UI
         ' thread.
-        sender.Tag = 2
+        sender.Tag = btmuzhuangtai.按下
         sender.Refresh()
         ' Buttons are matched by their exact caption, including the space between the two
         ' characters.
@@ -94,7 +94,7 @@ Partial Public Class Frmzhumianban
         End With
         ' Tag holds the button state: 0 normal, 1 hover, 2 pressed.
         Select Case sender.Tag
-            Case 0
+            Case btmuzhuangtai.正常
                 ' The points are swapped so the normal gradient runs white at the top to light
                 ' blue at the bottom.
                 PointF2 = New PointF(0.0F, 0.0F)
@@ -104,7 +104,7 @@ Partial Public Class Frmzhumianban
                 textBrush = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
 
                 Exit Select
-            Case 1
+            Case btmuzhuangtai.悬停
                 '经过
                 lg.InterpolationColors = colorbland
                 textBrush = Brushes.Orange
@@ -114,7 +114,7 @@ Partial Public Class Frmzhumianban
                 sss = 19
 
                 Exit Select
-            Case 2
+            Case btmuzhuangtai.按下
                 '之后
 
 
@@ -136,7 +136,7 @@ Partial Public Class Frmzhumianban
         ' Text is drawn 4 pixels from the top, starting at X = sss.
         e.Graphics.DrawString(jjj, Me.font1, textBrush, CSng(sss), CSng(4.0F))
         lg.Dispose()
-        If sender.Tag = 0 Then textBrush.Dispose()
+        If sender.Tag = btmuzhuangtai.正常 Then textBrush.Dispose()
     End Sub
     Private Sub zhenduanME(ByVal sender As Object, ByVal e As EventArgs)
     End Sub
@@ -193,17 +193,17 @@ Partial Public Class Frmzhumianban
 
 #Region "标签2事件"
     Private Sub CauseLabelMouseEnter(ByVal sender As Object, ByVal e As EventArgs)
-        sender.Tag = 1
+        sender.Tag = btmuzhuangtai.悬停
         sender.Refresh()
     End Sub
     Private Sub CauseLabelMouseLeave(ByVal sender As Object, ByVal e As EventArgs)
-        sender.Tag = 0
+        sender.Tag = btmuzhuangtai.正常
         sender.Refresh()
 
     End Sub
     Private Sub CauseLabelClick(ByVal sender As Object, ByVal e As EventArgs)
 
-        sender.Tag = 2
+        sender.Tag = btmuzhuangtai.按下
         sender.Refresh()
         Select Case sender.Text
             Case "添 加"
@@ -266,7 +266,7 @@ Partial Public Class Frmzhumianban
             .Positions = New Single() {0.0F, 0.5F, 1.0F}
         End With
         Select Case sender.Tag
-            Case 0
+            Case btmuzhuangtai.正常
                 PointF2 = New PointF(0.0F, 0.0F)
                 PointF1 = New PointF(0.0F, CSng(sender.Height))
                 lg.Dispose()
@@ -274,7 +274,7 @@ Partial Public Class Frmzhumianban
                 textBrush = New SolidBrush(Color.Brown)
 
                 Exit Select
-            Case 1
+            Case btmuzhuangtai.悬停
                 '经过
                 lg.InterpolationColors = colorbland
                 textBrush = Brushes.Orange
@@ -282,7 +282,7 @@ Partial Public Class Frmzhumianban
                 sss = 19
 
                 Exit Select
-            Case 2
+            Case btmuzhuangtai.按下
                 '之后
 
 
@@ -301,7 +301,7 @@ Partial Public Class Frmzhumianban
         e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(jjj, Me.font1, textBrush, CSng(sss), CSng(4.0F))
         lg.Dispose()
-        If sender.Tag = 0 Then textBrush.Dispose()
+        If sender.Tag = btmuzhuangtai.正常 Then textBrush.Dispose()
     End Sub
     Private Sub bingyinME(ByVal sender As Object, ByVal e As EventArgs)
     End Sub
@@ -351,17 +351,17 @@ Partial Public Class Frmzhumianban
 #End Region
 #Region "标签3事件------------------------------------------------------------------------------------------------------------"
     Private Sub OrderLabelMouseEnter(ByVal sender As Object, ByVal e As EventArgs)
-        sender.Tag = 1
+        sender.Tag = btmuzhuangtai.悬停
         sender.Refresh()
     End Sub
     Private Sub OrderLabelMouseLeave(ByVal sender As Object, ByVal e As EventArgs)
-        sender.Tag = 0
+        sender.Tag = btmuzhuangtai.正常
         sender.Refresh()
 
     End Sub
     Private Sub OrderLabelClick(ByVal sender As Object, ByVal e As EventArgs)
 
-        sender.Tag = 2
+        sender.Tag = btmuzhuangtai.按下
         sender.Refresh()
         Select Case sender.Text
             Case "添 加"

@@ -26,12 +26,12 @@ Partial Public Class Frmzhumianban
             .Positions = New Single() {0.0F, 0.5F, 1.0F}
         End With
         Select Case sender.Tag
-            Case 0 'MouseOut状态
+            Case btmuzhuangtai.正常 'MouseOut状态
                 linearBrush2.Dispose()
                 linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, CSng(sender.Height)), _
                                                         Color.White, Color.FromArgb(255, 192, 223, 252))
                 fontBrush = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
-            Case 1 'MouseOver状态
+            Case btmuzhuangtai.悬停 'MouseOver状态
                 linearBrush2.InterpolationColors = ColorBends
                 fontBrush = Brushes.Orange
                 ' Hover drops the character at index 1, so "添 加" is drawn as "添加", starting 4
@@ -39,7 +39,7 @@ Partial Public Class Frmzhumianban
                 ' throws.
                 wbzfc = wbzfc.Remove(1, 1)
                 zwsp = 19
-            Case 2 '鼠标点击状态
+            Case btmuzhuangtai.按下 '鼠标点击状态
                 ColorBends = New Drawing2D.ColorBlend(3)
                 With ColorBends
                     .Colors = New Color() {Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 238, 246, 255), Color.FromArgb(255, 192, 223, 252)}
@@ -54,7 +54,7 @@ Partial Public Class Frmzhumianban
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(wbzfc, font1, fontBrush, zwsp, 4)
         linearBrush2.Dispose()
-        If sender.Tag = 0 Then fontBrush.Dispose()
+        If sender.Tag = btmuzhuangtai.正常 Then fontBrush.Dispose()
     End Sub
     Private Sub YizhuMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
 
@@ -107,20 +107,20 @@ Partial Public Class Frmzhumianban
     End Sub
     Private Sub PrescriptionLabelMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Tag 1 selects the hover colours in the paint handler, and Refresh repaints at once.
-        sender.Tag = 1
+        sender.Tag = btmuzhuangtai.悬停
         sender.Refresh()
     End Sub
 
     Private Sub PrescriptionLabelMouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Tag 0 restores the normal look, including after a click has set it to 2.
-        sender.Tag = 0
+        sender.Tag = btmuzhuangtai.正常
         sender.Refresh()
     End Sub
 
     Private Sub PrescriptionLabelClick(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Tag 2 and Refresh run before the dialog opens, so the pressed look is drawn while the
         ' dialog is modal. Tag stays 2 until MouseLeave sets it back to 0.
-        sender.Tag = 2
+        sender.Tag = btmuzhuangtai.按下
         sender.Refresh()
         Select Case sender.Text
             Case "添 加"
@@ -212,17 +212,17 @@ Partial Public Class Frmzhumianban
             .Positions = New Single() {0.0F, 0.5F, 1.0F}
         End With
         Select Case sender.Tag
-            Case 0 'MouseOut状态
+            Case btmuzhuangtai.正常 'MouseOut状态
                 linearBrush2.Dispose()
                 linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, CSng(sender.Height)), _
                                                         Color.White, Color.FromArgb(255, 245, 217, 132))
                 fontBrush = New SolidBrush(Color.Brown)
-            Case 1 'MouseOver状态
+            Case btmuzhuangtai.悬停 'MouseOver状态
                 linearBrush2.InterpolationColors = ColorBends
                 fontBrush = Brushes.Orange
                 wbzfc = wbzfc.Remove(1, 1)
                 zwsp = 19
-            Case 2 '鼠标点击状态
+            Case btmuzhuangtai.按下 '鼠标点击状态
                 ColorBends = New Drawing2D.ColorBlend(3)
                 With ColorBends
                     .Colors = New Color() {Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 248, 234, 186), Color.FromArgb(255, 246, 224, 154)}
@@ -237,7 +237,7 @@ Partial Public Class Frmzhumianban
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(wbzfc, font1, fontBrush, zwsp, 4)
         linearBrush2.Dispose()
-        If sender.Tag = 0 Then fontBrush.Dispose()
+        If sender.Tag = btmuzhuangtai.正常 Then fontBrush.Dispose()
     End Sub
     Private Sub chufangME(ByVal sender As Object, ByVal e As System.EventArgs)
 
@@ -285,17 +285,17 @@ Partial Public Class Frmzhumianban
 
     End Sub
     Private Sub EffectLabelMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
-        sender.Tag = 1
+        sender.Tag = btmuzhuangtai.悬停
         sender.Refresh()
     End Sub
 
     Private Sub EffectLabelMouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
-        sender.Tag = 0
+        sender.Tag = btmuzhuangtai.正常
         sender.Refresh()
     End Sub
 
     Private Sub EffectLabelClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        sender.Tag = 2
+        sender.Tag = btmuzhuangtai.按下
         sender.Refresh()
         Select Case sender.Text
             Case "添 加"
@@ -372,17 +372,17 @@ Partial Public Class Frmzhumianban
             .Positions = New Single() {0.0F, 0.5F, 1.0F}
         End With
         Select Case sender.Tag
-            Case 0 'MouseOut状态
+            Case btmuzhuangtai.正常 'MouseOut状态
                 linearBrush2.Dispose()
                 linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, CSng(sender.Height)), _
                                                         Color.White, Color.FromArgb(255, 192, 223, 252))
                 fontBrush = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
-            Case 1 'MouseOver状态
+            Case btmuzhuangtai.悬停 'MouseOver状态
                 linearBrush2.InterpolationColors = ColorBends
                 fontBrush = Brushes.Orange
                 wbzfc = wbzfc.Remove(1, 1)
                 zwsp = 19
-            Case 2 '鼠标点击状态
+            Case btmuzhuangtai.按下 '鼠标点击状态
                 ColorBends = New Drawing2D.ColorBlend(3)
                 With ColorBends
                     .Colors = New Color() {Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 238, 246, 255), Color.FromArgb(255, 192, 223, 252)}
@@ -397,7 +397,7 @@ Partial Public Class Frmzhumianban
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(wbzfc, font1, fontBrush, zwsp, 4)
         linearBrush2.Dispose()
-        If sender.Tag = 0 Then fontBrush.Dispose()
+        If sender.Tag = btmuzhuangtai.正常 Then fontBrush.Dispose()
     End Sub
     Private Sub LiaoxiaoMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
 

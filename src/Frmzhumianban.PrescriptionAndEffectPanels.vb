@@ -21,18 +21,18 @@ Partial Public Class Frmzhumianban
         cbl.Colors = {Color.FromArgb(255, 238, 246, 255), Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 192, 223, 252)}
         cbl.Positions = {0, 0.5F, 1}
         Select Case sender.Tag
-            Case 0
+            Case btmuzhuangtai.正常
                 lgbs.Dispose()
                 lgbs = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.White, Color.FromArgb(255, 192, 223, 252))
                 bs = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
-            Case 1
+            Case btmuzhuangtai.悬停
                 lgbs.InterpolationColors = cbl '线性渐变量
                 bs = Brushes.Orange
                 ' Dropping the middle space leaves the two-character label, so the x offset moves
                 ' from 20 to 24.
                 btnName = btnName.Remove(1, 1)
                 btnNamex = 24
-            Case 2
+            Case btmuzhuangtai.按下
                 cbl.Colors = {Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 238, 246, 255), Color.FromArgb(255, 192, 223, 252)}
                 cbl.Positions = {0, 0.5F, 1}
                 ' Only the colour order differs from the hover state: white leads, giving the
@@ -44,7 +44,7 @@ Partial Public Class Frmzhumianban
         e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(btnName, font1, bs, btnNamex, 4)
         lgbs.Dispose()
-        If sender.Tag = 0 Then bs.Dispose()
+        If sender.Tag = btmuzhuangtai.正常 Then bs.Dispose()
     End Sub
     '*******处方*******
     Private Sub chufangP(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -172,25 +172,25 @@ xcxh:
         End If
     End Sub
     Private Sub PrescriptionMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)                  '鼠标按下
-        sender.Tag = 2
+        sender.Tag = btmuzhuangtai.按下
         sender.refresh()
     End Sub
     Private Sub PrescriptionMouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)                  '鼠标弹起
         ' After a dialog has been opened once, mouse-up shows the normal state instead of hover.
         ' Only the click handler sets the flag, and only to True.
         If IsPrescriptionEditing Then
-            sender.Tag = 0
+            sender.Tag = btmuzhuangtai.正常
         Else
-            sender.Tag = 1
+            sender.Tag = btmuzhuangtai.悬停
         End If
         sender.refresh()
     End Sub
     Private Sub PrescriptionMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)                                    '鼠标经过
-        sender.Tag = 1
+        sender.Tag = btmuzhuangtai.悬停
         sender.refresh()
     End Sub
     Private Sub PrescriptionMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)                                    '鼠标离开
-        sender.Tag = 0
+        sender.Tag = btmuzhuangtai.正常
         sender.refresh()
     End Sub
     Private Sub AddPrescriptionButtonPaint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)                  '按钮绘制
@@ -208,16 +208,16 @@ xcxh:
         cbl.Colors = {Color.FromArgb(255, 248, 234, 186), Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 246, 224, 154)}
         cbl.Positions = {0, 0.5F, 1}
         Select Case sender.Tag
-            Case 0
+            Case btmuzhuangtai.正常
                 lgbs.Dispose()
                 lgbs = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.White, Color.FromArgb(255, 245, 217, 132))
                 bs = New SolidBrush(Color.Brown)
-            Case 1
+            Case btmuzhuangtai.悬停
                 lgbs.InterpolationColors = cbl '线性渐变量
                 bs = Brushes.Orange
                 btnName = btnName.Remove(1, 1)
                 btnNamex = 24
-            Case 2
+            Case btmuzhuangtai.按下
                 cbl.Colors = {Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 248, 234, 186), Color.FromArgb(255, 246, 224, 154)}
                 cbl.Positions = {0, 0.5F, 1}
                 lgbs.InterpolationColors = cbl '线性渐变量
@@ -227,7 +227,7 @@ xcxh:
         e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(btnName, font1, bs, btnNamex, 4)
         lgbs.Dispose()
-        If sender.Tag = 0 Then bs.Dispose()
+        If sender.Tag = btmuzhuangtai.正常 Then bs.Dispose()
     End Sub
     '******疗效********
     Private Sub EffectPaint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -315,23 +315,23 @@ xclx:
         End If
     End Sub
     Private Sub EffectMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)                     '鼠标按下
-        sender.Tag = 2
+        sender.Tag = btmuzhuangtai.按下
         sender.refresh()
     End Sub
     Private Sub EffectMouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)                             '鼠标弹起
         If IsEffectEditing Then
-            sender.Tag = 0
+            sender.Tag = btmuzhuangtai.正常
         Else
-            sender.Tag = 1
+            sender.Tag = btmuzhuangtai.悬停
         End If
         sender.refresh()
     End Sub
     Private Sub EffectMouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)                                    '鼠标经过
-        sender.Tag = 1
+        sender.Tag = btmuzhuangtai.悬停
         sender.refresh()
     End Sub
     Private Sub EffectMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)                                    '鼠标离开
-        sender.Tag = 0
+        sender.Tag = btmuzhuangtai.正常
         sender.refresh()
     End Sub
 End Class

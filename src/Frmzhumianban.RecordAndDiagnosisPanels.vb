@@ -208,7 +208,7 @@ Partial Public Class Frmzhumianban
     ''' pressed.
     ''' </summary>
     Private Sub OnRecordMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        sender.Tag = 2
+        sender.Tag = btmuzhuangtai.按下
         sender.refresh()
     End Sub
 
@@ -216,21 +216,21 @@ Partial Public Class Frmzhumianban
         ' After the record dialog has been opened, a release goes back to the normal look instead
         ' of hover.
         If IsRecordDialogOpen Then
-            sender.Tag = 0
+            sender.Tag = btmuzhuangtai.正常
         Else
-            sender.Tag = 1
+            sender.Tag = btmuzhuangtai.悬停
         End If
         sender.refresh()
 
     End Sub
 
     Private Sub OnRecordMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
-        sender.Tag = 1
+        sender.Tag = btmuzhuangtai.悬停
         sender.refresh()
     End Sub
 
     Private Sub OnRecordMouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
-        sender.Tag = 0
+        sender.Tag = btmuzhuangtai.正常
         sender.refresh()
     End Sub
 
@@ -250,17 +250,17 @@ Partial Public Class Frmzhumianban
         Dim Pbqx As Integer = 20
         ' A Tag outside 0 to 2 keeps the default brown-to-gold fill with white text.
         Select Case sender.Tag
-            Case 0
+            Case btmuzhuangtai.正常
                 myBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.White, Color.FromArgb(255, 245, 217, 132))
                 bgrect = New SolidBrush(Color.Brown)
-            Case 1
+            Case btmuzhuangtai.悬停
                 myBrush2.InterpolationColors = blend
                 bgrect = Brushes.Orange
                 ' On hover the space in "添 加" is removed, and x moves from 20 to 24 to make up for
                 ' the shorter text.
                 a = a.Remove(1, 1)
                 Pbqx = 24
-            Case 2
+            Case btmuzhuangtai.按下
                 ' The pressed look reverses the hover blend, so the fill starts white at the top.
                 blend.Colors = _
                                           New Color() {Color.FromArgb(255, 255, 255, 255), _
@@ -291,7 +291,7 @@ Partial Public Class Frmzhumianban
     End Sub
 
     Private Sub antp_bqMD(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        sender.Tag = 2
+        sender.Tag = btmuzhuangtai.按下
         sender.refresh()
     End Sub
 
@@ -299,20 +299,20 @@ Partial Public Class Frmzhumianban
         ' After the picture dialog has been opened, a release goes back to the normal look instead
         ' of hover.
         If IsImageDialogOpen Then
-            sender.Tag = 0
+            sender.Tag = btmuzhuangtai.正常
         Else
-            sender.Tag = 1
+            sender.Tag = btmuzhuangtai.悬停
         End If
         sender.refresh()
     End Sub
 
     Private Sub antp_bqME(ByVal sender As Object, ByVal e As System.EventArgs)
-        sender.Tag = 1
+        sender.Tag = btmuzhuangtai.悬停
         sender.refresh()
     End Sub
 
     Private Sub antp_bqML(ByVal sender As Object, ByVal e As System.EventArgs)
-        sender.Tag = 0
+        sender.Tag = btmuzhuangtai.正常
         sender.refresh()
     End Sub
 
@@ -334,15 +334,15 @@ Partial Public Class Frmzhumianban
         ' Same Tag states as PaintRecordButton: 0 is normal, 1 is hover with the space removed, 2
         ' is pressed.
         Select Case sender.Tag
-            Case 0
+            Case btmuzhuangtai.正常
                 myBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.White, Color.FromArgb(255, 245, 217, 132))
                 bgrect = New SolidBrush(Color.Brown)
-            Case 1
+            Case btmuzhuangtai.悬停
                 myBrush2.InterpolationColors = blend
                 bgrect = Brushes.Orange
                 a = a.Remove(1, 1)
                 Pbqx = 24
-            Case 2
+            Case btmuzhuangtai.按下
                 blend.Colors = _
                                            New Color() {Color.FromArgb(255, 255, 255, 255), _
                                                         Color.FromArgb(255, 248, 234, 186), _

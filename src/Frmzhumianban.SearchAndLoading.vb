@@ -23,18 +23,18 @@ Partial Public Class Frmzhumianban
             Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 192, 223, 252)}
         blend.Positions = New Single() {0.0F, 0.5F, 1.0F}
         Select Case sender.Tag
-            Case 0
+            Case btmuzhuangtai.正常
                 lbrs.Dispose()
                 lbrs = New LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.White, Color.FromArgb(255, 192, 223, 252))
                 brs = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
-            Case 1
+            Case btmuzhuangtai.悬停
                 lbrs.InterpolationColors = blend
                 brs = Brushes.Orange
                 ' Dropping the space leaves two adjacent characters, so the text starts 4 px
                 ' further right (24 instead of 20).
                 str = str.Remove(1, 1)
                 strX = 24
-            Case 2
+            Case btmuzhuangtai.按下
                 ' Tag 2 swaps the first two stops so the top edge starts pure white instead of
                 ' pale blue.
                 blend.Colors = New Color() {Color.FromArgb(255, 255, 255, 255), _
@@ -47,7 +47,7 @@ Partial Public Class Frmzhumianban
         e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.DrawString(str, font1, brs, CSng(strX), 4)
         lbrs.Dispose()
-        If sender.Tag = 0 Then brs.Dispose()
+        If sender.Tag = btmuzhuangtai.正常 Then brs.Dispose()
     End Sub
 
     ''' <summary>

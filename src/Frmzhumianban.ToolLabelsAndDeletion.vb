@@ -267,7 +267,7 @@ Partial Public Class Frmzhumianban
 
             With lblgjt
                 ' Tag drives painting: 0 is normal, 1 is hover and 2 is clicked.
-                .Tag = 0
+                .Tag = btmuzhuangtai.正常
                 ' Buttons are 90 wide on a 100 step, leaving a 10-pixel gap: x = 300, 400, 500,
                 ' 600.
                 .SetBounds(300 + i * 100, 15, 90, 30)
@@ -289,7 +289,7 @@ Partial Public Class Frmzhumianban
             DiagnosisToolLabels.Add(lblgjt)
 
             With lblgjt
-                .Tag = 0
+                .Tag = btmuzhuangtai.正常
                 .SetBounds(300 + i * 100, 15, 90, 30)
                 .Text = lblmnglsit(i)
                 .TextAlign = ContentAlignment.MiddleCenter
@@ -309,7 +309,7 @@ Partial Public Class Frmzhumianban
             CauseToolLabels.Add(lblgjt)
 
             With lblgjt
-                .Tag = 0
+                .Tag = btmuzhuangtai.正常
                 .SetBounds(300 + i * 100, 15, 90, 30)
                 .Text = lblmnglsit(i)
                 .TextAlign = ContentAlignment.MiddleCenter
@@ -329,7 +329,7 @@ Partial Public Class Frmzhumianban
             OrderToolLabels.Add(lblgjt)
 
             With lblgjt
-                .Tag = 0
+                .Tag = btmuzhuangtai.正常
                 .SetBounds(300 + i * 100, 15, 90, 30)
                 .Text = lblmnglsit(i)
                 .TextAlign = ContentAlignment.MiddleCenter
@@ -352,7 +352,7 @@ Partial Public Class Frmzhumianban
             PrescriptionToolLabels.Add(lblgjt)
 
             With lblgjt
-                .Tag = 0
+                .Tag = btmuzhuangtai.正常
                 ' The prescription row starts at x 450 instead of 300.
                 .SetBounds(450 + i * 100, 15, 90, 30)
                 .Text = lblmnglsit(i)
@@ -373,7 +373,7 @@ Partial Public Class Frmzhumianban
             TherapyToolLabels.Add(lblgjt)
 
             With lblgjt
-                .Tag = 0
+                .Tag = btmuzhuangtai.正常
                 .SetBounds(300 + i * 100, 15, 90, 30)
                 .Text = lblmnglsit(i)
                 .TextAlign = ContentAlignment.MiddleCenter
@@ -390,21 +390,21 @@ Partial Public Class Frmzhumianban
 
     Private Sub OnDiseaseToolMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        sender.Tag = 1
+        sender.Tag = btmuzhuangtai.悬停
         sender.Refresh()
     End Sub
 
 
     Private Sub OnDiseaseToolMouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        sender.Tag = 0
+        sender.Tag = btmuzhuangtai.正常
         sender.Refresh()
     End Sub
 
     Private Sub OnDiseaseToolClick(ByVal sender As Object, ByVal e As System.EventArgs)
 
         ' Shows the clicked look before a dialog may open.
-        sender.Tag = 2
+        sender.Tag = btmuzhuangtai.按下
         sender.Refresh()
         ' The action is chosen by the caption text, so these strings must match the captions set
         ' in addgongjutiao exactly, including the space.
@@ -530,7 +530,7 @@ Partial Public Class Frmzhumianban
         cb.Positions = New Single() {0.0F, 0.5F, 1.0F}
 
         Select Case sender.Tag
-            Case 0
+            Case btmuzhuangtai.正常
                 p1 = New PointF(0, 0)
                 p2 = p1
                 p3 = New PointF(0, sender.Height)
@@ -538,7 +538,7 @@ Partial Public Class Frmzhumianban
                 linearBrush = New System.Drawing.Drawing2D.LinearGradientBrush(p1, p3, Color.White, Color.FromArgb(255, 245, 217, 132))
                 brush = New SolidBrush(Color.Brown)
 
-            Case 1
+            Case btmuzhuangtai.悬停
 
                 ' A three-stop blend replaces the two colours the brush was created with. Case 2
                 ' uses the same stops with the first two swapped.
@@ -554,7 +554,7 @@ Partial Public Class Frmzhumianban
                 x1 = 19
 
 
-            Case 2
+            Case btmuzhuangtai.按下
                 cb.Colors = New Color() {Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 248, 234, 186), Color.FromArgb(255, 246, 224, 154)}
                 cb.Positions = New Single() {0.0F, 0.5F, 1.0F}
 
@@ -570,7 +570,7 @@ Partial Public Class Frmzhumianban
         ' Uses font1 and a fixed y of 4 rather than the label's Font and TextAlign.
         e.Graphics.DrawString(s1, font1, brush, x1, 4)
         linearBrush.Dispose()
-        If sender.Tag = 0 Then brush.Dispose()
+        If sender.Tag = btmuzhuangtai.正常 Then brush.Dispose()
 
 
     End Sub
@@ -634,7 +634,7 @@ Partial Public Class Frmzhumianban
     End Sub
 
     Private Sub DiagnosisLabelMouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
-        sender.Tag = 1
+        sender.Tag = btmuzhuangtai.悬停
         sender.Refresh()
     End Sub
 End Class
