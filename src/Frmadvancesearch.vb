@@ -69,15 +69,9 @@ Public Class Frmadvancesearch
             llx_sql = " where " & llx_sql.Remove(0, 5)
         End If
         searchSQL = "SELECT * FROM 基本信息 " & llx_sql
-        Dim yaya, memory_jbxxno, memory As String
-        memory_jbxxno = ""
-        memory = ""
-        yaya = ""
         ' Slots 0 to 12 are columns 0 to 12 of SELECT *, read by position, so the table's column
         ' order must match and each column must read as a string.
         Dim jbxx(12) As String
-        Dim m As String = ""
-        Dim n As String = ""
         Dim i As Integer
         Dim cxsjk As New SqlConnection(ConnectionString)
 
@@ -92,20 +86,13 @@ Public Class Frmadvancesearch
 
         Do While reader.Read() = True
             Try
-                If reader.IsDBNull(0) Then : memory_jbxxno = "" : Else : memory_jbxxno = reader.GetString(0) : End If '序号。
-                jbxx(0) = memory_jbxxno
+                If reader.IsDBNull(0) Then : jbxx(0) = "" : Else : jbxx(0) = reader.GetString(0) : End If '序号。
                 If reader.IsDBNull(1) Then : jbxx(1) = "" : Else : jbxx(1) = reader.GetString(1) : End If '主索引。
 
-                If reader.IsDBNull(2) Then : memory = "" : Else : memory = reader.GetString(2) : End If '病历号。
-                jbxx(2) = memory
-                If reader.IsDBNull(4) Then : m = "" : Else : m = reader.GetString(4) : End If '性别。
-                jbxx(4) = m
-                If reader.IsDBNull(5) Then : n = "" : Else : n = reader.GetString(5) : End If '年龄。
-                jbxx(5) = n
-                If reader.IsDBNull(3) Then : yaya = "" : Else
-                    yaya = reader.GetString(3) '姓名。
-                End If
-                jbxx(3) = yaya
+                If reader.IsDBNull(2) Then : jbxx(2) = "" : Else : jbxx(2) = reader.GetString(2) : End If '病历号。
+                If reader.IsDBNull(4) Then : jbxx(4) = "" : Else : jbxx(4) = reader.GetString(4) : End If '性别。
+                If reader.IsDBNull(5) Then : jbxx(5) = "" : Else : jbxx(5) = reader.GetString(5) : End If '年龄。
+                If reader.IsDBNull(3) Then : jbxx(3) = "" : Else : jbxx(3) = reader.GetString(3) : End If '姓名。
                 For i = 6 To 12
                     If reader.IsDBNull(i) Then
                         jbxx(i) = ""
@@ -115,23 +102,23 @@ Public Class Frmadvancesearch
                 Next
                 ' Joins columns 1 to 12 with "^": 12 fields and 11 separators. Column 0 is kept
                 ' apart in xtbh_listb.
-                Dim temp6 As String = ""
+                Dim jbxxstr As String = ""
                 For i = 1 To 11
-                    temp6 = temp6 + jbxx(i) + "^"
+                    jbxxstr = jbxxstr + jbxx(i) + "^"
                 Next
-                temp6 = temp6 + jbxx(12)
+                jbxxstr = jbxxstr + jbxx(12)
                 '20121004：添加指令提示，直接显示哪一个查询结果的备份数量。
-                Dim userfulhs3 As Integer = 1
-                For i1 = 6 To 12
-                    If jbxx(i1) <> "" Then userfulhs3 += 1
+                Dim hangshu As Integer = 1
+                For i = 6 To 12
+                    If jbxx(i) <> "" Then hangshu += 1
                 Next
                 ' Every row that reads whole, named or not, gets its entry in all three lists at once,
                 ' so their indexes stay together.
-                xtbh_listb.Items.Add(memory_jbxxno)
-                Me.ListBox1.Items.Add(yaya & " " & memory & " " & m & " " & n)
-                If temp6 <> "" Then
+                xtbh_listb.Items.Add(jbxx(0))
+                Me.ListBox1.Items.Add(jbxx(3) & " " & jbxx(2) & " " & jbxx(4) & " " & jbxx(5))
+                If jbxxstr <> "" Then
                     ' Stored as "fields$count", which ListBox1_SelectedIndexChanged splits on "$".
-                    listb_jbxxhs.Items.Add(temp6 & "$" & userfulhs3.ToString)
+                    listb_jbxxhs.Items.Add(jbxxstr & "$" & hangshu.ToString)
                 End If
             Catch ex As System.Exception
                 ' A row that fails to read is reported and left out of all three lists, and reading
@@ -278,28 +265,28 @@ Public Class Frmadvancesearch
         Dim index As Integer = Me.ListBox1.SelectedIndex
         ' The selected index is only used when it is within the serial list.
         If index >= 0 AndAlso index < xtbh_listb.Items.Count Then
-            Dim i1 As String = CStr(xtbh_listb.Items.Item(index))
-            Dim userfulhs1 As Integer = 1
+            Dim xtbh As String = xtbh_listb.Items.Item(index)
+            Dim hangshu As Integer = 1
             If index < listb_jbxxhs.Items.Count Then
-                Dim myjb_jb_temp As String = listb_jbxxhs.Items.Item(index)
-                If myjb_jb_temp <> "" Then
-                    Dim str1() As String = myjb_jb_temp.Split("$")
+                Dim jbxxstr As String = listb_jbxxhs.Items.Item(index)
+                If jbxxstr <> "" Then
+                    Dim str1() As String = jbxxstr.Split("$")
                     If str1(0) <> "" Then
                         Frmzhumianban.BasicInfoData = str1(0)
                     End If
                     If str1.Count > 1 Then
                         ' The count piece is turned into an integer by implicit conversion.
-                        userfulhs1 = str1(1)
+                        hangshu = str1(1)
                     End If
                 End If
             End If
             ' The panel grows 40 per counted field over a base of 75; e.g. a count of 3 gives 195,
             ' and the range 1 to 8 gives 115 to 395.
-            Frmzhumianban.BasicInfoBox.Height = 75 + userfulhs1 * 40
+            Frmzhumianban.BasicInfoBox.Height = 75 + hangshu * 40
             Frmzhumianban.BasicInfoBox.Refresh()
 
             ' Val takes the leading number of the serial; text with no leading digits gives 0.
-            Frmzhumianban.CurrentIndex = Val(i1)
+            Frmzhumianban.CurrentIndex = Val(xtbh)
 
             Frmzhumianban.selbqjl()
         End If

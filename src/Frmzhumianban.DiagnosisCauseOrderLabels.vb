@@ -6,10 +6,7 @@ Imports System.Windows.Forms
 Partial Public Class Frmzhumianban
     Inherits Form
 
-#Region "公共方法------------------------------------------------------------------------------------------------------------------"
-
-
-#Region "标签1事件------------------------------------------------------------------------------------------------------------"
+#Region "诊断标签事件"
 
     Private Sub DiagnosisLabelMouseLeave(ByVal sender As Object, ByVal e As EventArgs)
         ' Leaving the button restores the normal look, even after a click.
@@ -76,19 +73,19 @@ Partial Public Class Frmzhumianban
         End Select
     End Sub
     Private Sub DiagnosisLabelPaint(ByVal sender As Object, ByVal e As PaintEventArgs)
-        Dim grect As New RectangleF(0, 0, CSng(sender.Width), CSng(sender.Height))
+        Dim grect As New RectangleF(0, 0, sender.Width, sender.Height)
 
         Dim PointF1 As New PointF(0.0F, 0.0F)
-        Dim PointF2 As New PointF(0.0F, CSng(sender.Height))
-        Dim colorbland As Drawing2D.ColorBlend
+        Dim PointF2 As New PointF(0.0F, sender.Height)
+        Dim blend As Drawing2D.ColorBlend
         ' This brown-to-gold brush with white text is drawn unchanged only when Tag is not 0, 1 or
         ' 2.
         Dim lg As New Drawing2D.LinearGradientBrush(PointF1, PointF2, Color.Brown, Color.FromArgb(255, 245, 217, 132))
         Dim textBrush As Brush = Brushes.White
-        Dim jjj As String = sender.Text
-        Dim sss As Integer = 15
-        colorbland = New Drawing2D.ColorBlend(3)
-        With colorbland
+        Dim caption As String = sender.Text
+        Dim captionX As Integer = 15
+        blend = New Drawing2D.ColorBlend(3)
+        With blend
             .Colors = New Color() {Color.FromArgb(255, 238, 246, 255), Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 192, 223, 252)}
             .Positions = New Single() {0.0F, 0.5F, 1.0F}
         End With
@@ -98,7 +95,7 @@ Partial Public Class Frmzhumianban
                 ' The points are swapped so the normal gradient runs white at the top to light
                 ' blue at the bottom.
                 PointF2 = New PointF(0.0F, 0.0F)
-                PointF1 = New PointF(0.0F, CSng(sender.Height))
+                PointF1 = New PointF(0.0F, sender.Height)
                 lg.Dispose()
                 lg = New Drawing2D.LinearGradientBrush(PointF2, PointF1, Color.White, Color.FromArgb(255, 192, 223, 252))
                 textBrush = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
@@ -106,25 +103,25 @@ Partial Public Class Frmzhumianban
                 Exit Select
             Case btmuzhuangtai.悬停
                 '经过
-                lg.InterpolationColors = colorbland
+                lg.InterpolationColors = blend
                 textBrush = Brushes.Orange
                 ' On hover the space at index 1 is removed, so "添 加" becomes "添加". The start X
                 ' moves from 15 to 19 to make up for the shorter text.
-                jjj = jjj.Remove(1, 1)
-                sss = 19
+                caption = caption.Remove(1, 1)
+                captionX = 19
 
                 Exit Select
             Case btmuzhuangtai.按下
                 '之后
 
 
-                With colorbland
+                With blend
                     ' The pressed state puts white at the top instead of in the middle, unlike the
                     ' hover blend.
                     .Colors = New Color() {Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 238, 246, 255), Color.FromArgb(255, 192, 223, 252)}
                     .Positions = New Single() {0.0F, 0.5F, 1.0F}
                 End With
-                lg.InterpolationColors = colorbland
+                lg.InterpolationColors = blend
                 textBrush = Brushes.Orange
 
                 Exit Select
@@ -133,8 +130,8 @@ Partial Public Class Frmzhumianban
 
         e.Graphics.FillRectangle(lg, grect)
         e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
-        ' Text is drawn 4 pixels from the top, starting at X = sss.
-        e.Graphics.DrawString(jjj, Me.font1, textBrush, CSng(sss), CSng(4.0F))
+        ' Text is drawn 4 pixels from the top, starting at X = captionX.
+        e.Graphics.DrawString(caption, Me.font1, textBrush, captionX, 4)
         lg.Dispose()
         If sender.Tag = btmuzhuangtai.正常 Then textBrush.Dispose()
     End Sub
@@ -151,47 +148,45 @@ Partial Public Class Frmzhumianban
     ''' </summary>
     Private Sub zhenduanMM(ByVal sender As Object, ByVal e As MouseEventArgs)
         ' Fixed offset from the top of an entry to the button row.
-        Dim je As Integer = 15
-        Dim lc As Integer
+        Dim labelTop As Integer = 15
+        Dim rowBottom As Integer
 
 
         If Me.DiagnosisListBox.Items.Count > 1 Then
-            For kkk As Integer = 1 To Me.DiagnosisListBox.Items.Count - 1
+            For i As Integer = 1 To Me.DiagnosisListBox.Items.Count - 1
                 ' The item is converted to Integer, so every item must be numeric.
-                lc = Me.DiagnosisListBox.Items(kkk)
+                rowBottom = Me.DiagnosisListBox.Items(i)
                 ' At or above the first boundary, the row sits at the top and entry 0 is selected.
                 If e.Y <= Me.DiagnosisListBox.Items(0) Then
-                    For iii As Integer = 0 To 2
-                        Me.DiagnosisToolLabels(iii).Top = je
+                    For m As Integer = 0 To 2
+                        Me.DiagnosisToolLabels(m).Top = labelTop
                     Next
                     Me._diagnosisSelectedIndex = 0
-                ElseIf e.Y <= lc And e.Y >= Me.DiagnosisListBox.Items(kkk - 1) Then
-                    For iii As Integer = 0 To 2
-                        Me.DiagnosisToolLabels(iii).Top = je + Me.DiagnosisListBox.Items(kkk - 1)
+                ElseIf e.Y <= rowBottom And e.Y >= Me.DiagnosisListBox.Items(i - 1) Then
+                    For m As Integer = 0 To 2
+                        Me.DiagnosisToolLabels(m).Top = labelTop + Me.DiagnosisListBox.Items(i - 1)
                     Next
-                    Me._diagnosisSelectedIndex = kkk
+                    Me._diagnosisSelectedIndex = i
                     Exit For
                 End If
 
             Next
 
         ElseIf Me.DiagnosisListBox.Items.Count = 1 Then
-            For iii As Integer = 0 To 2
-                Me.DiagnosisToolLabels(iii).Top = je
+            For m As Integer = 0 To 2
+                Me.DiagnosisToolLabels(m).Top = labelTop
             Next
             Me._diagnosisSelectedIndex = 0
         ElseIf Me.DiagnosisListBox.Items.Count = 0 Then
-            For iii As Integer = 0 To 2
-                Me.DiagnosisToolLabels(iii).Top = je
+            For m As Integer = 0 To 2
+                Me.DiagnosisToolLabels(m).Top = labelTop
             Next
         End If
 
     End Sub
 
 #End Region
-#Region "标签2事件------------------------------------------------------------------------------------------------------------"
-
-#Region "标签2事件"
+#Region "病因标签事件"
     Private Sub CauseLabelMouseEnter(ByVal sender As Object, ByVal e As EventArgs)
         sender.Tag = btmuzhuangtai.悬停
         sender.Refresh()
@@ -251,24 +246,24 @@ Partial Public Class Frmzhumianban
         End Select
     End Sub
     Private Sub CauseLabelPaint(ByVal sender As Object, ByVal e As PaintEventArgs)
-        Dim grect As New RectangleF(0, 0, CSng(sender.Width), CSng(sender.Height))
+        Dim grect As New RectangleF(0, 0, sender.Width, sender.Height)
 
         Dim PointF1 As New PointF(0.0F, 0.0F)
-        Dim PointF2 As New PointF(0.0F, CSng(sender.Height))
-        Dim colorbland As Drawing2D.ColorBlend
+        Dim PointF2 As New PointF(0.0F, sender.Height)
+        Dim blend As Drawing2D.ColorBlend
         Dim lg As New Drawing2D.LinearGradientBrush(PointF1, PointF2, Color.Brown, Color.FromArgb(255, 245, 217, 132))
         Dim textBrush As Brush = Brushes.White
-        Dim jjj As String = sender.Text
-        Dim sss As Integer = 15
-        colorbland = New Drawing2D.ColorBlend(3)
-        With colorbland
+        Dim caption As String = sender.Text
+        Dim captionX As Integer = 15
+        blend = New Drawing2D.ColorBlend(3)
+        With blend
             .Colors = New Color() {Color.FromArgb(255, 248, 234, 186), Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 246, 224, 154)}
             .Positions = New Single() {0.0F, 0.5F, 1.0F}
         End With
         Select Case sender.Tag
             Case btmuzhuangtai.正常
                 PointF2 = New PointF(0.0F, 0.0F)
-                PointF1 = New PointF(0.0F, CSng(sender.Height))
+                PointF1 = New PointF(0.0F, sender.Height)
                 lg.Dispose()
                 lg = New Drawing2D.LinearGradientBrush(PointF2, PointF1, Color.White, Color.FromArgb(255, 245, 217, 132))
                 textBrush = New SolidBrush(Color.Brown)
@@ -276,21 +271,21 @@ Partial Public Class Frmzhumianban
                 Exit Select
             Case btmuzhuangtai.悬停
                 '经过
-                lg.InterpolationColors = colorbland
+                lg.InterpolationColors = blend
                 textBrush = Brushes.Orange
-                jjj = jjj.Remove(1, 1)
-                sss = 19
+                caption = caption.Remove(1, 1)
+                captionX = 19
 
                 Exit Select
             Case btmuzhuangtai.按下
                 '之后
 
 
-                With colorbland
+                With blend
                     .Colors = New Color() {Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 248, 234, 186), Color.FromArgb(255, 246, 224, 154)}
                     .Positions = New Single() {0.0F, 0.5F, 1.0F}
                 End With
-                lg.InterpolationColors = colorbland
+                lg.InterpolationColors = blend
                 textBrush = Brushes.Orange
 
                 Exit Select
@@ -299,7 +294,7 @@ Partial Public Class Frmzhumianban
 
         e.Graphics.FillRectangle(lg, grect)
         e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
-        e.Graphics.DrawString(jjj, Me.font1, textBrush, CSng(sss), CSng(4.0F))
+        e.Graphics.DrawString(caption, Me.font1, textBrush, captionX, 4)
         lg.Dispose()
         If sender.Tag = btmuzhuangtai.正常 Then textBrush.Dispose()
     End Sub
@@ -312,44 +307,42 @@ Partial Public Class Frmzhumianban
     ''' Same placement rule as zhenduanMM, applied to the cause boundaries and buttons.
     ''' </summary>
     Private Sub bingyinMM(ByVal sender As Object, ByVal e As MouseEventArgs)
-        Dim je As Integer = 15
-        Dim lc As Integer
+        Dim labelTop As Integer = 15
+        Dim rowBottom As Integer
 
 
         If Me.CauseListBox.Items.Count > 1 Then
-            For kkk As Integer = 1 To Me.CauseListBox.Items.Count - 1
-                lc = Me.CauseListBox.Items(kkk)
+            For i As Integer = 1 To Me.CauseListBox.Items.Count - 1
+                rowBottom = Me.CauseListBox.Items(i)
                 If e.Y <= Me.CauseListBox.Items(0) Then
-                    For iii As Integer = 0 To 2
-                        Me.CauseToolLabels(iii).Top = je
+                    For m As Integer = 0 To 2
+                        Me.CauseToolLabels(m).Top = labelTop
                     Next
                     Me._causeSelectedIndex = 0
-                ElseIf e.Y <= lc And e.Y >= Me.CauseListBox.Items(kkk - 1) Then
-                    For iii As Integer = 0 To 2
-                        Me.CauseToolLabels(iii).Top = je + Me.CauseListBox.Items(kkk - 1)
+                ElseIf e.Y <= rowBottom And e.Y >= Me.CauseListBox.Items(i - 1) Then
+                    For m As Integer = 0 To 2
+                        Me.CauseToolLabels(m).Top = labelTop + Me.CauseListBox.Items(i - 1)
                     Next
-                    Me._causeSelectedIndex = kkk
+                    Me._causeSelectedIndex = i
                     Exit For
                 End If
 
             Next
 
         ElseIf Me.CauseListBox.Items.Count = 1 Then
-            For iii As Integer = 0 To 2
-                Me.CauseToolLabels(iii).Top = je
+            For m As Integer = 0 To 2
+                Me.CauseToolLabels(m).Top = labelTop
             Next
             Me._causeSelectedIndex = 0
         ElseIf Me.CauseListBox.Items.Count = 0 Then
-            For iii As Integer = 0 To 2
-                Me.CauseToolLabels(iii).Top = je
+            For m As Integer = 0 To 2
+                Me.CauseToolLabels(m).Top = labelTop
             Next
         End If
 
     End Sub
 #End Region
-
-#End Region
-#Region "标签3事件------------------------------------------------------------------------------------------------------------"
+#Region "医嘱标签事件"
     Private Sub OrderLabelMouseEnter(ByVal sender As Object, ByVal e As EventArgs)
         sender.Tag = btmuzhuangtai.悬停
         sender.Refresh()
@@ -409,8 +402,6 @@ Partial Public Class Frmzhumianban
                 Exit Select
         End Select
     End Sub
-#End Region
-
 #End Region
 
 End Class

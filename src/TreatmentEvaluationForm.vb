@@ -139,32 +139,32 @@ Public Class TreatmentEvaluationForm
         backPanel.Focus()
     End Sub
     Private Sub neirPanelP(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
-        Dim xywynyc As New RectangleF(0.0F, 0.0F, sender.Width, sender.Height)
-        Dim thndxywyc As New Drawing2D.ColorBlend(3)
-        With thndxywyc
+        Dim rect As New RectangleF(0.0F, 0.0F, sender.Width, sender.Height)
+        Dim blend As New Drawing2D.ColorBlend(3)
+        With blend
             ' The Brown and gold colors given to the brush constructor are replaced by this blend:
             ' light blue at the top, white in the middle, light blue at the bottom.
             .Colors = New Color() {Color.FromArgb(255, 238, 246, 255), Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 192, 223, 252)}
             .Positions = New Single() {0.0F, 0.5F, 1.0F}
         End With
-        Dim xpywync As New Drawing2D.LinearGradientBrush(New PointF(0.0F, 0.0F), New PointF(0.0F, sender.Height), _
+        Dim brush As New Drawing2D.LinearGradientBrush(New PointF(0.0F, 0.0F), New PointF(0.0F, sender.Height), _
                                                          Color.Brown, Color.FromArgb(255, 245, 217, 132))
-        xpywync.InterpolationColors = thndxywyc
-        e.Graphics.FillRectangle(xpywync, xywynyc)
-        xpywync.Dispose()
+        brush.InterpolationColors = blend
+        e.Graphics.FillRectangle(brush, rect)
+        brush.Dispose()
     End Sub
     Private Sub TreatmentEvaluationForm_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        Dim xywynyc As New RectangleF(0.0F, 0.0F, sender.Width, sender.Height)
-        Dim thndxywyc As New Drawing2D.ColorBlend(3)
-        With thndxywyc
+        Dim rect As New RectangleF(0.0F, 0.0F, sender.Width, sender.Height)
+        Dim blend As New Drawing2D.ColorBlend(3)
+        With blend
             .Colors = New Color() {Color.FromArgb(255, 238, 246, 255), Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 192, 223, 252)}
             .Positions = New Single() {0.0F, 0.5F, 1.0F}
         End With
-        Dim xpywync As New Drawing2D.LinearGradientBrush(New PointF(0.0F, 0.0F), New PointF(0.0F, sender.Height), _
+        Dim brush As New Drawing2D.LinearGradientBrush(New PointF(0.0F, 0.0F), New PointF(0.0F, sender.Height), _
                                                          Color.Brown, Color.FromArgb(255, 245, 217, 132))
-        xpywync.InterpolationColors = thndxywyc
-        e.Graphics.FillRectangle(xpywync, xywynyc)
-        xpywync.Dispose()
+        brush.InterpolationColors = blend
+        e.Graphics.FillRectangle(brush, rect)
+        brush.Dispose()
     End Sub
 
     Private Sub lxsave()
