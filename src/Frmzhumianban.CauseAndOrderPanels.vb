@@ -1,12 +1,6 @@
 Partial Public Class Frmzhumianban
     Inherits System.Windows.Forms.Form
-#Region "类变量声明"
-#End Region
-
-#Region "内容模板界面元素句柄"
-#End Region
-
-#Region "1.3病因诱因"
+#Region "病因诱因"
     ''添加病因诱因
     Private Sub AddButtonMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         sender.Tag = btmuzhuangtai.按下
@@ -106,11 +100,9 @@ Partial Public Class Frmzhumianban
                     PbsizeChange(1)
                 Else
                     For j = 0 To bingyshuju.Count - 1 '条数据
-                        Dim dqty As String
                         Dim xz() As String
                         If bingyshuju(j) <> "" Then
-                            dqty = bingyshuju(j)
-                            xz = dqty.Split("^"c)
+                            xz = bingyshuju(j).Split("^"c)
                             ' Only entries of exactly nine '^' fields are drawn: field 0 is the
                             ' date and fields 1 to 8 take the labels in rbs by index i - 1. Other
                             ' entries draw nothing but still get a separator and a list item.
@@ -126,11 +118,10 @@ Partial Public Class Frmzhumianban
                                 ixd += 1
                                 For i = 1 To xz.Count - 1 '具体数据
                                     If xz(i) <> "" Then
-                                        Dim m_like As New Drawing.SizeF(0, 0)
                                         ' Wrapping width is fixed from ConditionRecordBox. The
                                         ' height of 10000 only caps the measurement.
                                         Dim m_size As New Drawing.SizeF(ConditionRecordBox.Width - 280, 10000)
-                                        m_like = e.Graphics.MeasureString(xz(i), Me.font1, m_size)
+                                        Dim m_like As Drawing.SizeF = e.Graphics.MeasureString(xz(i), Me.font1, m_size)
                                         ' The Single-to-Integer conversion rounds to nearest,
                                         ' halves to even, so a value measured 72 px tall advances
                                         ' 3 rows (120 px), and one 60 px tall (2.5) advances 2.
@@ -250,7 +241,7 @@ Partial Public Class Frmzhumianban
     End Sub
 #End Region
 
-#Region "1.6医嘱"
+#Region "医嘱"
     ''' <summary>
     ''' Paints the medical-orders panel the same way. Items are numbered and start at x = 120, and
     ''' the order list gets each entry's bottom y.
@@ -276,11 +267,9 @@ Partial Public Class Frmzhumianban
                     PbsizeChange(1)
                 Else
                     For j = 0 To OrderData.Count - 1 '条数据
-                        Dim dqty As String
                         Dim xz() As String
                         If OrderData(j) <> "" Then
-                            dqty = OrderData(j)
-                            xz = dqty.Split("$"c)
+                            xz = OrderData(j).Split("$"c)
                             ' An order entry is a date and a '^'-separated item list joined by
                             ' '$'. Any other number of '$' parts draws nothing for that entry.
                             If xz.Count = 2 Then
@@ -290,13 +279,11 @@ Partial Public Class Frmzhumianban
                                 End If
                                 ixd += 1
                                 If xz(1) <> "" Then
-                                    Dim bgs As String = xz(1)
-                                    Dim lxsj() As String = bgs.Split("^"c)
+                                    Dim lxsj() As String = xz(1).Split("^"c)
                                     For i = 0 To lxsj.Count - 1 '具体数据
                                         If lxsj(i) <> "" Then
-                                            Dim m_like As New Drawing.SizeF(0, 0)
                                             Dim m_size As New Drawing.SizeF(ConditionRecordBox.Width - 280, 10000)
-                                            m_like = e.Graphics.MeasureString(lxsj(i), Me.font1, m_size)
+                                            Dim m_like As Drawing.SizeF = e.Graphics.MeasureString(lxsj(i), Me.font1, m_size)
                                             Dim sjgd As Integer = m_like.Height / 24
                                             Dim rectFzy As New Drawing.RectangleF(120, 30 + ixd * 40, m_like.Width, m_like.Height)
                                             Using sf As New Drawing.StringFormat
