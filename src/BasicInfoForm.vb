@@ -16,7 +16,7 @@ Public Class BasicInfoForm
     Private backPanel As New Panel
     Private neirPanel As New Panel
     Private Sub BasicInfoForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Bounds = New Rectangle(161, 128, Module1.widb - (36 * 9), Module1.FormHeightBase - (31 * 5))
+        Me.Bounds = New Rectangle(161, 128, widb - 324, FormHeightBase - 155)
         jbxx_buju()
         ' A non-empty daorushuju means an existing record is being edited. It is loaded only after
         ' jbxx_buju has created the controls that daorujbxxbiao fills.

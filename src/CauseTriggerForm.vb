@@ -140,7 +140,6 @@ Public Class CauseTriggerForm
             ' A row is written only when at least one of the eight fields has text. If all are
             ' empty, nothing is saved, yet the dialog still closes with OK.
             If (s = 1) Then
-                Dim dqxstiaos = Frmzhumianban.CurrentIndex.ToString
                 Dim myCnnS As New SqlClient.SqlConnection(ConnectionString)
                 Dim myCmdS As New SqlClient.SqlCommand("insert into 病因诱因 values(@bingyinbianhao,@binglibianhao,@jiluriqi,@bingyin,@bingyinms,@bingyinkzff,@bingyinkzqk,@youyin,@youyinms,@youyinkzff,@youyinkzqk)", myCnnS)
                 myCmdS.Parameters.Add("@bingyinbianhao", SqlDbType.VarChar, 50, "病因编号")
@@ -158,7 +157,7 @@ Public Class CauseTriggerForm
                 ' The new number is the current maximum plus one, stored as text, e.g. max 12
                 ' gives "13".
                 myCmdS.Parameters("@bingyinbianhao").Value = (maxbh + 1).ToString
-                myCmdS.Parameters("@binglibianhao").Value = dqxstiaos
+                myCmdS.Parameters("@binglibianhao").Value = Frmzhumianban.CurrentIndex.ToString
                 ' The date is stored as the picker's display text, so its format follows the
                 ' picker's format and culture.
                 myCmdS.Parameters("@jiluriqi").Value = DTP1.Text

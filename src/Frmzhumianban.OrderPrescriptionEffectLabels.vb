@@ -10,13 +10,13 @@ Partial Public Class Frmzhumianban
         Dim ColorBends As Drawing2D.ColorBlend
         Dim wbzfc As String
         Dim zwsp As Integer
-        Dim rect As New RectangleF(0, 0, CSng(sender.Width), CSng(sender.Height))
+        Dim rect As New RectangleF(0, 0, sender.Width, sender.Height)
 
         Dim linearBrush2 As Drawing2D.LinearGradientBrush
-        linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, CSng(sender.Height)), _
+        linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), _
                                                         Color.Brown, Color.FromArgb(255, 245, 217, 132))
         fontBrush = Brushes.White
-        wbzfc = CStr(sender.Text)
+        wbzfc = sender.Text
         zwsp = 15
         ColorBends = New Drawing2D.ColorBlend(3)
         With ColorBends
@@ -28,7 +28,7 @@ Partial Public Class Frmzhumianban
         Select Case sender.Tag
             Case btmuzhuangtai.正常 'MouseOut状态
                 linearBrush2.Dispose()
-                linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, CSng(sender.Height)), _
+                linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), _
                                                         Color.White, Color.FromArgb(255, 192, 223, 252))
                 fontBrush = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
             Case btmuzhuangtai.悬停 'MouseOver状态
@@ -198,13 +198,13 @@ Partial Public Class Frmzhumianban
         Dim ColorBends As Drawing2D.ColorBlend
         Dim wbzfc As String
         Dim zwsp As Integer
-        Dim rect As New RectangleF(0, 0, CSng(sender.Width), CSng(sender.Height))
+        Dim rect As New RectangleF(0, 0, sender.Width, sender.Height)
 
         Dim linearBrush2 As Drawing2D.LinearGradientBrush
-        linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, CSng(sender.Height)), _
+        linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), _
                                                         Color.Brown, Color.FromArgb(255, 245, 217, 132))
         fontBrush = Brushes.White
-        wbzfc = CStr(sender.Text)
+        wbzfc = sender.Text
         zwsp = 15
         ColorBends = New Drawing2D.ColorBlend(3)
         With ColorBends
@@ -214,7 +214,7 @@ Partial Public Class Frmzhumianban
         Select Case sender.Tag
             Case btmuzhuangtai.正常 'MouseOut状态
                 linearBrush2.Dispose()
-                linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, CSng(sender.Height)), _
+                linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), _
                                                         Color.White, Color.FromArgb(255, 245, 217, 132))
                 fontBrush = New SolidBrush(Color.Brown)
             Case btmuzhuangtai.悬停 'MouseOver状态
@@ -358,13 +358,13 @@ Partial Public Class Frmzhumianban
         Dim ColorBends As Drawing2D.ColorBlend
         Dim wbzfc As String
         Dim zwsp As Integer
-        Dim rect As New RectangleF(0, 0, CSng(sender.Width), CSng(sender.Height))
+        Dim rect As New RectangleF(0, 0, sender.Width, sender.Height)
 
         Dim linearBrush2 As Drawing2D.LinearGradientBrush
-        linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, CSng(sender.Height)), _
+        linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), _
                                                         Color.Brown, Color.FromArgb(255, 245, 217, 132))
         fontBrush = Brushes.White
-        wbzfc = CStr(sender.Text)
+        wbzfc = sender.Text
         zwsp = 15
         ColorBends = New Drawing2D.ColorBlend(3)
         With ColorBends
@@ -374,7 +374,7 @@ Partial Public Class Frmzhumianban
         Select Case sender.Tag
             Case btmuzhuangtai.正常 'MouseOut状态
                 linearBrush2.Dispose()
-                linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, CSng(sender.Height)), _
+                linearBrush2 = New Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), _
                                                         Color.White, Color.FromArgb(255, 192, 223, 252))
                 fontBrush = New SolidBrush(Color.FromArgb(255, 89, 102, 214))
             Case btmuzhuangtai.悬停 'MouseOver状态

@@ -117,14 +117,14 @@ Partial Public Class Frmzhumianban
                                 If jf(ii).IndexOf("（") = -1 Then
                                     jf(ii) = "(" + jf(ii)
                                 Else
-                                    jf(ii) = CStr(jf(ii)).Replace("（", "(")
+                                    jf(ii) = jf(ii).Replace("（", "(")
                                 End If
                             End If
                             If jf(ii).IndexOf(")") = -1 Then
                                 If jf(ii).IndexOf("）") = -1 Then
                                     jf(ii) = jf(ii) + ")"
                                 Else
-                                    jf(ii) = CStr(jf(ii)).Replace("）", ")")
+                                    jf(ii) = jf(ii).Replace("）", ")")
                                 End If
                             End If
                             ' The amount sits 50 px right of its herb and 16 px higher, above the
@@ -266,11 +266,10 @@ xcxh:
                 ' Field ii takes label msz(ii - 1), so the loop starts at 1 to skip the date.
                 For ii As Integer = 1 To py.Count - 1
                     If py(ii) <> "" Then
-                        Dim szhDY As System.Drawing.SizeF = New System.Drawing.SizeF(0, 0)
                         ' Text wraps at ConditionRecordBox width minus 280. The 10000 px height
                         ' only bounds the measurement.
                         Dim szhK As System.Drawing.SizeF = New Drawing.SizeF(ConditionRecordBox.Width - 280, 10000)
-                        szhDY = e.Graphics.MeasureString(py(ii), font1, szhK)
+                        Dim szhDY As System.Drawing.SizeF = e.Graphics.MeasureString(py(ii), font1, szhK)
                         ' Each 24 px of measured text advances one 40 px row. For example, 48 px
                         ' gives 2 rows (80 px). Assigning the Single rounds it, so a height under
                         ' 12 gives 0 and the next field overlaps.

@@ -45,14 +45,13 @@ Partial Public Class Frmzhumianban
                             ' from "主 诉" through "辅助检查".
                             For i = 2 To 7 Step 1
                                 If sjku(i) <> "" Then
-                                    Dim szMeasure As New SizeF(0.0!, 0.0!)
                                     Dim constraintSize As New SizeF(ConditionRecordBox.Width - 280, 10000)
-                                    szMeasure = e.Graphics.MeasureString(sjku(i), font1, constraintSize)
+                                    Dim szMeasure As SizeF = e.Graphics.MeasureString(sjku(i), font1, constraintSize)
                                     ' The rows a section takes come from its wrapped height
-                                    ' divided by 24, with CType rounding half to even. A 72-pixel
+                                    ' divided by 24, rounded half to even. A 72-pixel
                                     ' block advances 3 rows (120 px), and a 60-pixel block gives
                                     ' 2.5, which rounds to 2.
-                                    Dim stHH As Integer = CType(szMeasure.Height / 24, Integer)
+                                    Dim stHH As Integer = szMeasure.Height / 24
                                     Dim rectF3 As New RectangleF(120, 30 + sjhh * 40, szMeasure.Width, szMeasure.Height)
                                     Using sf As New System.Drawing.StringFormat()
                                         sf.Alignment = StringAlignment.Near
@@ -101,7 +100,7 @@ Partial Public Class Frmzhumianban
                                             End If
                                             ' Pictures are placed at 20 + sjhh * 40, which is 10
                                             ' px above where text in the same row would go.
-                                            Dim destRect As New RectangleF(zf, 20 + sjhh * 40, CType(ImageSize * CurrentImage.Width / CurrentImage.Height, Single), ImageSize)
+                                            Dim destRect As New RectangleF(zf, 20 + sjhh * 40, ImageSize * CurrentImage.Width / CurrentImage.Height, ImageSize)
                                             Dim sourceRect As New RectangleF(0, 0, CurrentImage.Width, CurrentImage.Height)
                                             e.Graphics.DrawImage(CurrentImage, destRect, sourceRect, GraphicsUnit.Pixel)
                                             zf = zf + (ImageSize * CurrentImage.Width / CurrentImage.Height + 10)
@@ -396,10 +395,9 @@ Partial Public Class Frmzhumianban
                                     Dim sjk() As String = sjka(2).Split("^")
                                     For j As Integer = 0 To sjk.Count - 1 Step 1
                                         If sjk(j) <> "" Then
-                                            Dim szMeasure As New SizeF(0.0!, 0.0!)
                                             Dim constraintSize As New SizeF(ConditionRecordBox.Width - 280, 10000)
-                                            szMeasure = e.Graphics.MeasureString(sjk(j), font1, constraintSize)
-                                            Dim stHH As Integer = CType(szMeasure.Height / 24, Integer)
+                                            Dim szMeasure As SizeF = e.Graphics.MeasureString(sjk(j), font1, constraintSize)
+                                            Dim stHH As Integer = szMeasure.Height / 24
                                             Dim rectF3 As New RectangleF(120, 30 + i * 40, szMeasure.Width, szMeasure.Height)
                                             Using sf As New System.Drawing.StringFormat()
                                                 sf.Alignment = StringAlignment.Near

@@ -12,7 +12,7 @@ Partial Public Class Frmzhumianban
     ''' brown-to-gold gradient with white text.
     ''' </summary>
     Private Sub anxj_lxP(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
-        Dim rect As New RectangleF(0.0F, 0.0F, CSng(sender.Width), CSng(sender.Height))
+        Dim rect As New RectangleF(0.0F, 0.0F, sender.Width, sender.Height)
 
         Dim lbrs As New LinearGradientBrush(New PointF(0, 0), New PointF(0, sender.Height), Color.Brown, Color.FromArgb(255, 245, 217, 132))
         Dim brs As Brush = Brushes.White
@@ -45,7 +45,7 @@ Partial Public Class Frmzhumianban
         End Select
         e.Graphics.FillRectangle(lbrs, rect)
         e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
-        e.Graphics.DrawString(str, font1, brs, CSng(strX), 4)
+        e.Graphics.DrawString(str, font1, brs, strX, 4)
         lbrs.Dispose()
         If sender.Tag = btmuzhuangtai.正常 Then brs.Dispose()
     End Sub
@@ -216,8 +216,7 @@ Partial Public Class Frmzhumianban
     Private Sub chabqjl(ByVal str As String)
         bqjlsj_list.Items.Clear()
         DiseaseRecordCodes = ""
-        Dim conStr As String = ConnectionString
-        Dim conn As New System.Data.SqlClient.SqlConnection(conStr)
+        Dim conn As New System.Data.SqlClient.SqlConnection(ConnectionString)
         Dim commd As New System.Data.SqlClient.SqlCommand()
         commd.Connection = conn
         commd.CommandText = "select * from 病情记录 where 病历编号=@binglihao"
@@ -288,8 +287,7 @@ Partial Public Class Frmzhumianban
     Private Sub chazd(ByVal str As String)
         zdsj_list.Items.Clear()
         _diagnosisCode = ""
-        Dim conStr As String = ConnectionString
-        Dim conn As New System.Data.SqlClient.SqlConnection(conStr)
+        Dim conn As New System.Data.SqlClient.SqlConnection(ConnectionString)
         Dim commd As New System.Data.SqlClient.SqlCommand()
         commd.Connection = conn
         commd.CommandText = "select * from 诊断 where 病历编号=@binglihao"
@@ -348,8 +346,7 @@ Partial Public Class Frmzhumianban
     Private Sub chabingyin(ByVal str As String)
         bybhstr = ""
         bysj_list.Items.Clear()
-        Dim conStr As String = ConnectionString
-        Dim conn As New System.Data.SqlClient.SqlConnection(conStr)
+        Dim conn As New System.Data.SqlClient.SqlConnection(ConnectionString)
         Dim commd As New System.Data.SqlClient.SqlCommand()
         commd.Connection = conn
         commd.CommandText = "select * from 病因诱因 where 病历编号=@binglihao"
@@ -408,8 +405,7 @@ Partial Public Class Frmzhumianban
     Private Sub chayizhu(ByVal str As String)
         _orderCode = ""
         yzsj_list.Items.Clear()
-        Dim conStr As String = ConnectionString
-        Dim conn As New System.Data.SqlClient.SqlConnection(conStr)
+        Dim conn As New System.Data.SqlClient.SqlConnection(ConnectionString)
         Dim commd As New System.Data.SqlClient.SqlCommand()
         commd.Connection = conn
         commd.CommandText = "select * from 医嘱 where 病历编号=@binglihao"
@@ -468,8 +464,7 @@ Partial Public Class Frmzhumianban
     Private Sub chachuf(ByVal str As String)
         PrescriptionCodes = ""
         cfsj_list.Items.Clear()
-        Dim conStr As String = ConnectionString
-        Dim conn As New System.Data.SqlClient.SqlConnection(conStr)
+        Dim conn As New System.Data.SqlClient.SqlConnection(ConnectionString)
         Dim commd As New System.Data.SqlClient.SqlCommand()
         commd.Connection = conn
         commd.CommandText = "select * from 处方 where 病历编号=@binglihao"
@@ -528,8 +523,7 @@ Partial Public Class Frmzhumianban
     Private Sub chaliaoxiao(ByVal str As String)
         TherapyCodes = ""
         lxsj_list.Items.Clear()
-        Dim conStr As String = ConnectionString
-        Dim conn As New System.Data.SqlClient.SqlConnection(conStr)
+        Dim conn As New System.Data.SqlClient.SqlConnection(ConnectionString)
         Dim commd As New System.Data.SqlClient.SqlCommand()
         commd.Connection = conn
         commd.CommandText = "select * from 疗效 where 病历编号=@binglihao"

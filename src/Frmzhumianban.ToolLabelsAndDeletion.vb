@@ -45,20 +45,16 @@ Partial Public Class Frmzhumianban
 
     '小提醒表移动事件
     Private Sub OnItemListMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        Dim mY As Integer
-
-        mY = e.Y
-
         If ItemListBox.Items.Count > 0 Then
 
 
             ' Rows are taken to be 20 pixels tall, so the row is e.Y \ 20. For example, e.Y = 45
             ' gives row 2. Positions past the last item are ignored.
-            If mY \ 20 > -1 And mY \ 20 < ItemListBox.Items.Count Then
+            If e.Y \ 20 > -1 And e.Y \ 20 < ItemListBox.Items.Count Then
                 ' The flag stays True only while SelectedIndex is set, so the SelectionChanged
                 ' handler returns without loading anything.
                 IsListUpdating = True
-                stsind = mY \ 20
+                stsind = e.Y \ 20
                 ItemListBox.SelectedIndex = stsind
                 IsListUpdating = False
 
@@ -465,7 +461,7 @@ Partial Public Class Frmzhumianban
                         ' The record is deleted only after OK. The list is then reloaded for the
                         ' same patient.
                         Dim result As DialogResult = MessageBox.Show("确定要删除当前病情记录吗？", "提示信息！", MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation)
-                        If result = result.OK Then
+                        If result = Windows.Forms.DialogResult.OK Then
                             DeleteDiseaseRecord(b1(SelectedRecordIndex))
                             chabqjl(CurrentIndex.ToString)
                             ConditionRecordBox.Refresh()
@@ -596,7 +592,7 @@ Partial Public Class Frmzhumianban
 
             For i = 1 To ListBox1.Items.Count - 1
                 ' Every item must convert to Integer, or this throws.
-                Dim itml As Integer = CType(ListBox1.Items(i), Integer)
+                Dim itml As Integer = ListBox1.Items(i)
                 If e.Y <= ListBox1.Items(0) Then
                     For m = 0 To 3
                         ' This indexes labels 0 to 3, so it needs the four disease tool labels

@@ -51,7 +51,6 @@ Public Class chufzidingyi
             myCnnS.Close()
             myCnnS.Dispose()
         Else
-            Dim bahaos = Frmzhumianban.CurrentIndex.ToString
             Dim myCnnS As New SqlConnection(ConnectionString)
             Dim myCmdS As New SqlCommand("insert into 设置 values(@shezhileixing,@shezhixinxi)", myCnnS)
             myCmdS.Parameters.Add("@shezhileixing", SqlDbType.VarChar, 50, "设置类型")
