@@ -6,8 +6,8 @@ Imports System.Drawing.Printing
 Public Class Dayin
     Public PrescriptionText As String = ""
     ''' <summary>
-    ''' Only preparation notes use this font, because Paint and PrintText2 shadow the name with a
-    ''' local bold font.
+    ''' Only preparation notes use this font, because Paint and PrintPrescriptionPage shadow the name
+    ''' with a local bold font.
     ''' </summary>
     Dim fontjf As Font = New Font("宋体", 12)
     ''' <summary>
@@ -139,7 +139,7 @@ Public Class Dayin
         Try
             '打印所显示的图片
             Dim pd As New System.Drawing.Printing.PrintDocument()
-            AddHandler pd.PrintPage, AddressOf PrintText2
+            AddHandler pd.PrintPage, AddressOf PrintPrescriptionPage
             pd.Print()
             pd.Dispose()
         Catch ex As Exception
@@ -150,7 +150,7 @@ Public Class Dayin
     ''' This repeats the Paint layout with a fixed 790 px width, so layout changes must be made in
     ''' both places.
     ''' </summary>
-    Private Sub PrintText2(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PrintPrescriptionPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
         Dim myPen2 As Pen = New Pen(System.Drawing.Color.Black, 2)
         Dim Rects(0) As RectangleF
         Rects(0) = New RectangleF(10, 10, 790, PrescriptionCanvas.Height - 20)

@@ -4,14 +4,14 @@ Partial Public Class Frmzhumianban
 
 #Region "内容标签页"
     '按钮单击事件
-    Private Sub ShowBasicInfoTab()
-        ' All tab handlers do the same thing: they move focus to the content panel and hide both
-        ' list boxes, so any tab change closes the search lists.
+    Private Sub BasicInfoBoxClick()
+        ' All panel click handlers do the same thing: they move focus to the content panel and hide
+        ' both list boxes, so a click on any panel closes the search lists.
         neir_mb.Focus()
         Listb_ss.Hide()
         ItemListBox.Hide()
     End Sub
-    Private Sub ShowHistoryTab()
+    Private Sub ConditionRecordBoxClick()
         neir_mb.Focus()
         Listb_ss.Hide()
         ItemListBox.Hide()
@@ -26,7 +26,7 @@ Partial Public Class Frmzhumianban
         Listb_ss.Hide()
         ItemListBox.Hide()
     End Sub
-    Private Sub ShowOrdersTab()
+    Private Sub OrderBoxClick()
         neir_mb.Focus()
         Listb_ss.Hide()
         ItemListBox.Hide()
@@ -36,7 +36,7 @@ Partial Public Class Frmzhumianban
         Listb_ss.Hide()
         ItemListBox.Hide()
     End Sub
-    Private Sub ShowEffectTab()
+    Private Sub EffectBoxClick()
         neir_mb.Focus()
         Listb_ss.Hide()
         ItemListBox.Hide()

@@ -74,13 +74,13 @@ Partial Public Class Frmzhumianban
         neir_mb.SetBounds(0, 0, widb - 20, back_mb.Height)
         neir_mb.BackColor = Color.White
         Dim mbkuan As Integer = Math.Max(neir_mb.Width - 40, 900)
-        addmianban(BasicInfoBox, mbkuan, AddressOf PaintBasicInfoBox, Nothing, AddressOf ShowBasicInfoTab)
-        addmianban(ConditionRecordBox, mbkuan, AddressOf PaintRecordPanel, AddressOf OnDiseaseRecordMouseMove, AddressOf ShowHistoryTab)
+        addmianban(BasicInfoBox, mbkuan, AddressOf PaintBasicInfoBox, Nothing, AddressOf BasicInfoBoxClick)
+        addmianban(ConditionRecordBox, mbkuan, AddressOf PaintRecordPanel, AddressOf OnDiseaseRecordMouseMove, AddressOf ConditionRecordBoxClick)
         addmianban(zhenduan, mbkuan, AddressOf zhenduanP, AddressOf zhenduanMM, AddressOf zhenduanC)
         addmianban(bingyin, mbkuan, AddressOf bingyinP, AddressOf bingyinMM, AddressOf bingyinC)
-        addmianban(OrderBox, mbkuan, AddressOf OrderPaint, AddressOf YizhuMouseMove, AddressOf ShowOrdersTab)
+        addmianban(OrderBox, mbkuan, AddressOf OrderPaint, AddressOf YizhuMouseMove, AddressOf OrderBoxClick)
         addmianban(chufang, mbkuan, AddressOf chufangP, AddressOf chufangMM, AddressOf chufangC)
-        addmianban(EffectBox, mbkuan, AddressOf EffectPaint, AddressOf OnEffectRecordMouseMove, AddressOf ShowEffectTab)
+        addmianban(EffectBox, mbkuan, AddressOf EffectPaint, AddressOf OnEffectRecordMouseMove, AddressOf EffectBoxClick)
         BasicInfoBox.Top = 20
         PbsizeChange(1)
         '基本信息的新建、修改、删除按钮

@@ -142,7 +142,7 @@ Public Class PrescriptionTests
                 Assert.Equal(470, preview.PrescriptionCanvas.Height)
                 Using page As New Bitmap(1800, 600), g As Graphics = Graphics.FromImage(page)
                     g.Clear(Color.White)
-                    CallPrivate(preview, "PrintText2", Nothing, New Printing.PrintPageEventArgs(g, New Rectangle(0, 0, 1800, 600), New Rectangle(0, 0, 1800, 600), New Printing.PageSettings()))
+                    CallPrivate(preview, "PrintPrescriptionPage", Nothing, New Printing.PrintPageEventArgs(g, New Rectangle(0, 0, 1800, 600), New Rectangle(0, 0, 1800, 600), New Printing.PageSettings()))
                     Assert.All(Enumerable.Range(805, 995), Sub(x) Assert.Equal(Color.White.ToArgb(), page.GetPixel(x, 455).ToArgb()))
                 End Using
                 preview.Close()
