@@ -7,8 +7,8 @@ Module Module1
     Public GuideImage As Image
     Public GuideImageHover As Image
     ''' <summary>
-    ''' These stay 0 until assigned. TreatmentEvaluationForm subtracts 324 and 155 from them for its
-    ''' bounds.
+    ''' The screen's working area, 0 until the main window's layout sets it. The dialogs subtract 324
+    ''' and 155 from it for their bounds.
     ''' </summary>
     Public widb As Integer = 0
     Public FormHeightBase As Integer = 0
@@ -17,7 +17,7 @@ Module Module1
     Public username As String = ""
     Public userpassword As String = ""
     ''' <summary>
-    ''' Every query in TreatmentEvaluationForm opens its connection with this string.
+    ''' Every query on the jalnonia database opens its connection with this string.
     ''' </summary>
     Public ConnectionString As String = "Data Source=LocalHost\SQLEXPRESS;Initial Catalog=jalnonia;Integrated Security=True"
     Public sjDataSet As New DataSet
