@@ -1,6 +1,3 @@
-Imports System
-Imports System.Drawing
-Imports System.Windows.Forms
 Imports System.Drawing.Printing
 
 Public Class Dayin

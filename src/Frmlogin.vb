@@ -1,7 +1,4 @@
-Imports System
-Imports System.Windows.Forms
 Imports System.ComponentModel
-Imports System.Drawing
 Imports System.IO
 Imports System.IO.File
 Imports System.Data.SqlClient

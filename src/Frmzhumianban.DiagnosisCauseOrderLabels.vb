@@ -1,8 +1,3 @@
-Imports System
-Imports System.Collections.Generic
-Imports System.Drawing
-Imports System.Windows.Forms
-
 Partial Public Class Frmzhumianban
     Inherits Form
 

@@ -1,4 +1,3 @@
-Imports System.Data
 Imports System.Data.SqlClient
 Public Class chufzidingyi
     Dim shezhistr As String = ""
