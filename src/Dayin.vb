@@ -55,7 +55,7 @@ Public Class Dayin
             e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
             e.Graphics.DrawString("姓名:" + CurrentPatientName + "  性别:" + CurrentGender + "  年龄:" + CurrentAge + "  病历号:" + CurrentCaseNumber + "   处方日期：" + str(0), fontjf, brushstr, linelett, linetop)
 
-            Dim pjfznunt As Integer = 2
+            Dim hang As Integer = 2
 
             ' The three "^" lists pair by index, so the dose and note lists need at least as many
             ' entries as the herb list.
@@ -64,7 +64,7 @@ Public Class Dayin
             Dim yjjfs() As String = str(3).Split("^")
             Dim gml As String = "g"
 
-            Dim canshuo As Integer = 0
+            Dim yaoshu As Integer = 0
             For i As Integer = 0 To ypdqs.Count - 1
                 ' Blank or single-space names are skipped and take no grid cell, but index i still
                 ' pairs them with their dose and note.
@@ -77,15 +77,15 @@ Public Class Dayin
                     End If
 
                     ' Four herbs per row in 180 px columns, counting only drawn herbs. The fifth
-                    ' herb (canshuo 4) gives yy 0 and row 3, so it lands at x 40, y 150.
-                    Dim yy As Integer = canshuo Mod 4
-                    If (canshuo <> 0 AndAlso yy = 0) Then
-                        pjfznunt = pjfznunt + 1
+                    ' herb (yaoshu 4) gives yy 0 and row 3, so it lands at x 40, y 150.
+                    Dim yy As Integer = yaoshu Mod 4
+                    If (yaoshu <> 0 AndAlso yy = 0) Then
+                        hang = hang + 1
                     End If
-                    canshuo = canshuo + 1
+                    yaoshu = yaoshu + 1
 
                     e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
-                    e.Graphics.DrawString(ypdqs(i) + " " + sldqs(i) + " " + gml, fontjf, brushstr, 40 + yy * 180, 30 + pjfznunt * 40)
+                    e.Graphics.DrawString(ypdqs(i) + " " + sldqs(i) + " " + gml, fontjf, brushstr, 40 + yy * 180, 30 + hang * 40)
 
                     ' A note is always shown in ASCII brackets: a full-width bracket is converted
                     ' and a missing one is added. "先煎" becomes "(先煎)".
@@ -107,22 +107,22 @@ Public Class Dayin
                         End If
                         ' Me.fontjf is the 12 pt class font, not the 15 pt bold local, so the note
                         ' is drawn smaller in dark red, 16 px above and 30 px right of its herb.
-                        e.Graphics.DrawString(yjjfs(i), Me.fontjf, brushstr3, 20 + yy * 180 + 50, 30 + pjfznunt * 40 - 16)
+                        e.Graphics.DrawString(yjjfs(i), Me.fontjf, brushstr3, 20 + yy * 180 + 50, 30 + hang * 40 - 16)
                     End If
 
                 End If
             Next
             ' This skips one row below the last herb row before the dose count and usage line.
-            pjfznunt = pjfznunt + 1
+            hang = hang + 1
 
             e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
-            e.Graphics.DrawString(str(5) + " 剂     " + str(6) + "       " + str(4), fontjf, brushstr, PrescriptionCanvas.Width / 2 - 100, 40 + pjfznunt * 40)
-            pjfznunt = pjfznunt + 1
+            e.Graphics.DrawString(str(5) + " 剂     " + str(6) + "       " + str(4), fontjf, brushstr, PrescriptionCanvas.Width / 2 - 100, 40 + hang * 40)
+            hang = hang + 1
 
             ' This compares the text bottom with 90% of the panel height, which is the canvas
             ' height set at load, and lengthens the canvas inside the scrolling panel.
-            If (40 + pjfznunt * 40 > Panel1.Height * 0.9) Then
-                PrescriptionCanvas.Height = 30 + pjfznunt * 40
+            If (40 + hang * 40 > Panel1.Height * 0.9) Then
+                PrescriptionCanvas.Height = 30 + hang * 40
             End If
             brushstr.Dispose() : fontjf.Dispose() : fonttitle.Dispose()
 
@@ -169,14 +169,14 @@ Public Class Dayin
             ev.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
             ev.Graphics.DrawString("姓名:" + CurrentPatientName + "  性别:" + CurrentGender + "  年龄:" + CurrentAge + "  病历号:" + CurrentCaseNumber + "   处方日期：" + str(0), fontjf, brushstr, linelett, linetop)
 
-            Dim pjfznunt As Integer = 2
+            Dim hang As Integer = 2
 
             Dim ypdqs() As String = str(1).Split("^")
             Dim sldqs() As String = str(2).Split("^")
             Dim yjjfs() As String = str(3).Split("^")
             Dim gml As String = "g"
 
-            Dim canshuo As Integer = 0
+            Dim yaoshu As Integer = 0
             For i As Integer = 0 To ypdqs.Count - 1
                 If (ypdqs(i) <> "" And ypdqs(i) <> " ") Then
                     If (ypdqs(i) = "蜈蚣") Then
@@ -185,14 +185,14 @@ Public Class Dayin
                         gml = "g"
                     End If
 
-                    Dim yy As Integer = canshuo Mod 4
-                    If (canshuo <> 0 AndAlso yy = 0) Then
-                        pjfznunt = pjfznunt + 1
+                    Dim yy As Integer = yaoshu Mod 4
+                    If (yaoshu <> 0 AndAlso yy = 0) Then
+                        hang = hang + 1
                     End If
-                    canshuo = canshuo + 1
+                    yaoshu = yaoshu + 1
 
                     ev.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
-                    ev.Graphics.DrawString(ypdqs(i) + " " + sldqs(i) + " " + gml, fontjf, brushstr, 40 + yy * 180, 30 + pjfznunt * 40)
+                    ev.Graphics.DrawString(ypdqs(i) + " " + sldqs(i) + " " + gml, fontjf, brushstr, 40 + yy * 180, 30 + hang * 40)
 
                     If (yjjfs(i).Trim() <> "") Then
                         If (yjjfs(i).IndexOf("(") = -1) Then
@@ -210,16 +210,16 @@ Public Class Dayin
                                 yjjfs(i) = yjjfs(i).Replace("）", ")")
                             End If
                         End If
-                        ev.Graphics.DrawString(yjjfs(i), Me.fontjf, brushstr3, 20 + yy * 180 + 50, 30 + pjfznunt * 40 - 16)
+                        ev.Graphics.DrawString(yjjfs(i), Me.fontjf, brushstr3, 20 + yy * 180 + 50, 30 + hang * 40 - 16)
                     End If
 
                 End If
             Next
 
-            pjfznunt = pjfznunt + 1
+            hang = hang + 1
 
             ev.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
-            ev.Graphics.DrawString(str(5) + " 剂     " + str(6) + "       " + str(4), fontjf, brushstr, 790 / 2 - 100, 40 + pjfznunt * 40)
+            ev.Graphics.DrawString(str(5) + " 剂     " + str(6) + "       " + str(4), fontjf, brushstr, 790 / 2 - 100, 40 + hang * 40)
             brushstr.Dispose() : fontjf.Dispose() : fonttitle.Dispose()
 
         End If
